@@ -1,0 +1,52 @@
+Partial Class frmUtils
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lnkRun As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtScheduleDef As System.Windows.Forms.TextBox
+    Friend WithEvents lnkFormExport As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkGenDummyVideo As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkKMLImport As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel4 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkBatch As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkDissolve As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkResort As System.Windows.Forms.LinkLabel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lnkExtractD1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkApplyRatings As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel5 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkApplyPointRating As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkFixSignId As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkSplit As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkMergeJFLs As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkByPass As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkApplyCounty As System.Windows.Forms.LinkLabel
+    Friend WithEvents panelLiceGen As System.Windows.Forms.Panel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtMobileLics As System.Windows.Forms.TextBox
+    Friend WithEvents txtExpiry As System.Windows.Forms.TextBox
+    Friend WithEvents txtCompany As System.Windows.Forms.TextBox
+    Friend WithEvents lnkLicGen As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkShowKey As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkRoundabouts As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkReGrade As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkPhotoReport As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkPhotoRenaming As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkNRAshow As System.Windows.Forms.LinkLabel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents lnkRunPhotoNameChange As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtPhotoUpdateSource As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtPhotoField As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtPhotoDate As System.Windows.Forms.TextBox
+    Friend WithEvents lnkBulkEdit As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkGenRailForms As System.Windows.Forms.LinkLabel
+End Class

@@ -7,7 +7,7 @@ Public Class frmLogin
     Private Sub StartMainApp()
 
         f = New frmMain
-        frmMain.Show()
+        f.Show()
         Me.Close()
 
     End Sub

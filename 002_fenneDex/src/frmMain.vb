@@ -1,0 +1,40 @@
+' The main window: one page a view, each view filling its page.
+Public Class frmMain
+
+    ' The version of the terms that must be accepted (frmTCs stores it as TandC).
+    Private Const TERMSVERSION As Integer = 1
+
+    Private _fTransition As New frmTransisition
+
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        If kmtUtils.ToInt(kmtUtils.GetConfigSetting("TandC")) < TERMSVERSION Then
+            Using f As New frmTCs(TERMSVERSION)
+                f.ShowDialog(Me)
+            End Using
+            If kmtUtils.ToInt(kmtUtils.GetConfigSetting("TandC")) < TERMSVERSION Then
+                Me.Close()
+                Exit Sub
+            End If
+        End If
+
+        ToolTips.AddToolTIps(sender)
+
+    End Sub
+
+    Private Sub AddView(sTitle As String, cView As Control)
+        Dim tp As New TabPage(sTitle)
+        cView.Dock = DockStyle.Fill
+        tp.Controls.Add(cView)
+        tabViews.TabPages.Add(tp)
+    End Sub
+
+    Private Sub tabViews_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles tabViews.Selecting
+        If Me.Visible Then _fTransition.FadeOut(True, tabViews)
+    End Sub
+
+    Private Sub tabViews_Selected(sender As Object, e As TabControlEventArgs) Handles tabViews.Selected
+        _fTransition.FadeOut(False, tabViews)
+    End Sub
+
+End Class

@@ -903,6 +903,11 @@ Partial Public Class pelritoDBaccess
         Return iCount
     End Function
 
+    'The whole table as JFL: the first column is the FOID, the second the geometry as WKT.
+    Public Function FastMapExport(sTable As String, sFile As String) As Integer
+        Return RebuildJFLfromDBquery(sFile, "SELECT * FROM " & sTable, sTable, "WKT")
+    End Function
+
     'Use for WEB.
     Public Function SimpleQuery(sSQL As String) As Integer
         If _bConnectionKeptOpen = False Then

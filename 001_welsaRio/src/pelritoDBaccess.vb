@@ -125,7 +125,7 @@ Partial Public Class pelritoDBaccess
                     Return _readerLITE.GetString(iInx)
                 Catch ex As Exception
                     Try
-                        Return _readerLITE.GetString(iInx)
+                        Return _readerLITE.GetValue(iInx).ToString
                     Catch Xex As Exception
                         Return ""
                     End Try

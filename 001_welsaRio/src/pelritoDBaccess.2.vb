@@ -106,7 +106,10 @@ Partial Public Class pelritoDBaccess
             sWHERE &= "editted<" & SQLAccessDate(dtUpper) & " AND "
         End If
         If sUser <> "" Then
-            sWHERE &= "user='" & Replace(sUser, "'", "''") & "' AND "
+            sWHERE &= "username='" & Replace(sUser, "'", "''") & "' AND "
+        End If
+        If sJOB <> "" Then
+            sWHERE &= "job='" & Replace(sJOB, "'", "''") & "' AND "
         End If
         If bOnlyNotExported = True Then
             If sFile.Contains("BRIRERA") Then

@@ -5,6 +5,7 @@ Public Class frmMain
     Private Const TERMSVERSION As Integer = 1
 
     Private _fTransition As New frmTransisition
+    Friend WithEvents viewMap As New MapReview
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -18,6 +19,9 @@ Public Class frmMain
             End If
         End If
 
+        AddView("Map", viewMap)
+        viewMap.myInit()
+
         ToolTips.AddToolTIps(sender)
 
     End Sub
@@ -27,6 +31,10 @@ Public Class frmMain
         cView.Dock = DockStyle.Fill
         tp.Controls.Add(cView)
         tabViews.TabPages.Add(tp)
+    End Sub
+
+    Private Sub viewMap_eSetOpenJobCaption(sCaption As String) Handles viewMap.eSetOpenJobCaption
+        Me.Text = "Daldarix Desktop" & If(sCaption = "", "", " - " & sCaption)
     End Sub
 
     Private Sub tabViews_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles tabViews.Selecting

@@ -317,6 +317,7 @@ Public Class ExportHelper
             Dim sFormPath As String = GetFormFilePath(sClass)
             If Not File.Exists(sFormPath) Then
                 sLastClassProcessed = sClass
+                sJFS = ""
                 Return "Blue,3"
             End If
             sJFS = ReadCompleteFile(sFormPath)

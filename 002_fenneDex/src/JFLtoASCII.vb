@@ -1,0 +1,462 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports System.Xml.Linq
+Imports Ionic.Zip
+
+' Converts between JFL jobs and plain text formats (CSV, DXF, MapInfo MID/MIF, KML/KMZ, the MX7
+' panorama CSV), and cuts JFL lines into segments. Geometry is written in the files' WKT dialect.
+Public Class JFLtoASCII
+
+#Region "Imports into JFL"
+
+    ''' <summary>
+    ''' One feature a row. The first row names the columns. The class is IMPORTCSVFEATURE (else the
+    ''' file name), the FOID the IMPORTCSVFOIDFIELD column (else the row number). The point is at
+    ''' the X/EASTING and Y/NORTHING columns, or at the LAT and LNG/LON columns (WGS84, converted
+    ''' to the GPSCOORDSYS grid). The other columns become attributes.
+    ''' </summary>
+    Public Function ConvertCSVtoJFL(sCSV As String, sJFL As String, sUser As String) As Boolean
+        Try
+            Dim lstRows As List(Of String()) = ReadDelimited(sCSV, ",")
+            If lstRows.Count = 0 Then Return False
+            Dim aNames() As String = lstRows(0)
+            Dim sClass As String = GetConfigSetting("IMPORTCSVFEATURE")
+            If sClass = "" Then sClass = FileTitle(sCSV)
+            Dim iFOID As Integer = FindColumn(aNames, Regex.Escape(GetConfigSetting("IMPORTCSVFOIDFIELD")))
+            Dim iX, iY As Integer
+            Dim bLatLng As Boolean = Not FindXYColumns(aNames, False, iX, iY)
+            If bLatLng Then FindXYColumns(aNames, True, iX, iY)
+            Using sw As StreamWriter = OpenJFL(sJFL, sUser)
+                For iRow As Integer = 1 To lstRows.Count - 1
+                    Dim a() As String = lstRows(iRow)
+                    Dim sGeom As String = ""
+                    If iX >= 0 Then
+                        sGeom = ToPoint(ToDouble(Cell(a, iX)), ToDouble(Cell(a, iY)), bLatLng).asWKT()
+                    End If
+                    Dim sAttribs As String = ""
+                    For i As Integer = 0 To aNames.Length - 1
+                        If i <> iX AndAlso i <> iY Then sAttribs &= mkAttrib(aNames(i), Cell(a, i))
+                    Next
+                    Dim sFOID As String = If(iFOID >= 0, Cell(a, iFOID), iRow.ToString)
+                    WriteFeature(sw, sClass, sFOID, New List(Of String) From {sGeom}, sAttribs)
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertCSVtoJFL " & sCSV & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' POINT, LINE, LWPOLYLINE and POLYLINE entities of an ASCII DXF; the layer is the class (with
+    ''' _Point, _Linear or _Area added when APPENDDXFGEOMTYPE is "1"), the handle the FOID. A
+    ''' closed polyline becomes a POLYGON.
+    ''' </summary>
+    Public Function ConvertDXFtoJFL(sDXF As String, sJFL As String, sUser As String) As Boolean
+        Try
+            Dim sLines() As String = File.ReadAllLines(sDXF)
+            ' Group code and value pairs of the ENTITIES section, one list an entity.
+            Dim lstEntities As New List(Of List(Of KeyValuePair(Of Integer, String)))
+            Dim bInEntities As Boolean = False
+            For i As Integer = 0 To sLines.Length - 2 Step 2
+                Dim iCode As Integer = ToInt(sLines(i))
+                Dim sValue As String = sLines(i + 1).Trim
+                If iCode = 2 AndAlso sValue = "ENTITIES" Then bInEntities = True
+                If iCode = 0 AndAlso sValue = "ENDSEC" Then bInEntities = False
+                If Not bInEntities Then Continue For
+                If iCode = 0 Then lstEntities.Add(New List(Of KeyValuePair(Of Integer, String)))
+                If lstEntities.Count > 0 Then lstEntities.Last.Add(New KeyValuePair(Of Integer, String)(iCode, sValue))
+            Next
+            Dim bAppendType As Boolean = GetConfigSetting("APPENDDXFGEOMTYPE") = "1"
+            Using sw As StreamWriter = OpenJFL(sJFL, sUser)
+                Dim iCount As Integer = 0
+                For iEnt As Integer = 0 To lstEntities.Count - 1
+                    Dim ent As List(Of KeyValuePair(Of Integer, String)) = lstEntities(iEnt)
+                    Dim lstPts As New List(Of dPT3d)
+                    Dim bClosed As Boolean = (ToInt(DXFValue(ent, 70)) And 1) = 1
+                    Select Case ent(0).Value
+                        Case "POINT", "LINE", "LWPOLYLINE"
+                            For Each kv In ent
+                                If kv.Key = 10 OrElse kv.Key = 11 Then lstPts.Add(New dPT3d(ToDouble(kv.Value), 0, 0))
+                                If (kv.Key = 20 OrElse kv.Key = 21) AndAlso lstPts.Count > 0 Then lstPts.Last.Y = ToDouble(kv.Value)
+                            Next
+                        Case "POLYLINE"
+                            ' The vertices follow as VERTEX entities up to SEQEND.
+                            Do While iEnt + 1 < lstEntities.Count AndAlso lstEntities(iEnt + 1)(0).Value = "VERTEX"
+                                iEnt += 1
+                                lstPts.Add(New dPT3d(ToDouble(DXFValue(lstEntities(iEnt), 10)), ToDouble(DXFValue(lstEntities(iEnt), 20)), 0))
+                            Loop
+                        Case Else
+                            Continue For
+                    End Select
+                    If lstPts.Count = 0 Then Continue For
+                    iCount += 1
+                    Dim sType As String = If(ent(0).Value = "POINT", "Point", If(bClosed, "Area", "Linear"))
+                    Dim sGeom As String = If(sType = "Point", lstPts(0).asWKT(), PolyLinetoWKT(lstPts, bClosed))
+                    Dim sClass As String = DXFValue(ent, 8)
+                    If bAppendType Then sClass &= "_" & sType
+                    Dim sFOID As String = DXFValue(ent, 5)
+                    If sFOID = "" Then sFOID = iCount.ToString
+                    WriteFeature(sw, sClass, sFOID, New List(Of String) From {sGeom}, "")
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertDXFtoJFL " & sDXF & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A MapInfo MID/MIF pair (either name may be given): Point, Line, Pline and Region objects
+    ''' with their MID row as attributes. The class is the file name, the FOID the
+    ''' IMPORTCSVFOIDFIELD column (else the row number). Each part of a multi-part object is a
+    ''' feature of its own. A CoordSys of Earth Projection 1 is latitude/longitude and is converted
+    ''' to the GPSCOORDSYS grid.
+    ''' </summary>
+    Public Function ConvertMIDMIFtoJFL(sMID As String, sJFL As String, sUser As String) As Boolean
+        Try
+            Dim sMIF() As String = File.ReadAllLines(Path.ChangeExtension(sMID, ".MIF"))
+            Dim sDelim As String = vbTab
+            Dim bLatLng As Boolean = False
+            Dim lstNames As New List(Of String)
+            Dim i As Integer = 0
+            ' The header, up to "Data".
+            Do While i < sMIF.Length
+                Dim sLine As String = sMIF(i).Trim
+                i += 1
+                Dim sKey As String = getCSVField(0, sLine, " ").ToUpper
+                If sKey = "DATA" Then Exit Do
+                If sKey = "DELIMITER" Then sDelim = sLine.Split(""""c)(1)
+                If sKey = "COORDSYS" Then bLatLng = Regex.IsMatch(sLine, "Earth\s+Projection\s+1\s*,", RegexOptions.IgnoreCase)
+                If sKey = "COLUMNS" Then
+                    For c As Integer = 1 To ToInt(getCSVField(1, sLine, " "))
+                        lstNames.Add(getCSVField(0, sMIF(i).Trim, " "))
+                        i += 1
+                    Next
+                End If
+            Loop
+            Dim lstRows As List(Of String()) = ReadDelimited(Path.ChangeExtension(sMID, ".MID"), sDelim)
+            Dim aNames() As String = lstNames.ToArray
+            Dim iFOID As Integer = FindColumn(aNames, Regex.Escape(GetConfigSetting("IMPORTCSVFOIDFIELD")))
+            Dim sClass As String = FileTitle(sMID)
+            Dim iRow As Integer = -1
+            Using sw As StreamWriter = OpenJFL(sJFL, sUser)
+                Do While i < sMIF.Length
+                    Dim a() As String = Tokens(sMIF(i))
+                    i += 1
+                    If a.Length = 0 Then Continue Do
+                    Dim lstGeoms As New List(Of String)
+                    Select Case a(0).ToUpper
+                        Case "POINT"
+                            lstGeoms.Add(ToPoint(ToDouble(a(1)), ToDouble(a(2)), bLatLng).asWKT())
+                        Case "LINE"
+                            lstGeoms.Add(PolyLinetoWKT(New List(Of dPT3d) From {ToPoint(ToDouble(a(1)), ToDouble(a(2)), bLatLng), ToPoint(ToDouble(a(3)), ToDouble(a(4)), bLatLng)}, False))
+                        Case "PLINE", "REGION"
+                            ' "Pline n" is one section of n nodes; "Pline Multiple k" and "Region k"
+                            ' are k sections, each starting with its node count.
+                            Dim bRegion As Boolean = a(0).ToUpper = "REGION"
+                            Dim bMultiple As Boolean = bRegion OrElse (a.Length > 1 AndAlso a(1).ToUpper = "MULTIPLE")
+                            Dim iSections As Integer = If(bRegion, ToInt(a(1)), If(bMultiple, ToInt(a(2)), 1))
+                            For s As Integer = 1 To iSections
+                                Dim iNodes As Integer
+                                If bMultiple OrElse a.Length < 2 Then
+                                    iNodes = ToInt(sMIF(i)) : i += 1
+                                Else
+                                    iNodes = ToInt(a(1))
+                                End If
+                                Dim lstPts As New List(Of dPT3d)
+                                For n As Integer = 1 To iNodes
+                                    Dim xy() As String = Tokens(sMIF(i))
+                                    lstPts.Add(ToPoint(ToDouble(xy(0)), ToDouble(xy(1)), bLatLng))
+                                    i += 1
+                                Next
+                                lstGeoms.Add(PolyLinetoWKT(lstPts, bRegion))
+                            Next
+                        Case "NONE", "ARC", "TEXT", "RECT", "ROUNDRECT", "ELLIPSE", "MULTIPOINT", "COLLECTION"
+                            ' Objects without a JFL geometry still take their MID row.
+                        Case Else
+                            Continue Do
+                    End Select
+                    iRow += 1
+                    If lstGeoms.Count = 0 Then Continue Do
+                    Dim aRow() As String = If(iRow < lstRows.Count, lstRows(iRow), New String() {})
+                    Dim sAttribs As String = ""
+                    For c As Integer = 0 To aNames.Length - 1
+                        sAttribs &= mkAttrib(aNames(c), Cell(aRow, c))
+                    Next
+                    Dim sFOID As String = If(iFOID >= 0, Cell(aRow, iFOID), (iRow + 1).ToString)
+                    WriteFeature(sw, sClass, sFOID, lstGeoms, sAttribs)
+                Loop
+            End Using
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertMIDMIFtoJFL " & sMID & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The placemarks of a KML, or of the KML inside a KMZ: points, lines and polygons (outer
+    ''' rings), WGS84 converted to the GPSCOORDSYS grid, with their name, description and
+    ''' ExtendedData as attributes. The FOID is the placemark's id, else its number. A KMZ is a
+    ''' reflectivity survey: its features are of class "Reflect" (their Rating comes from the data);
+    ''' a KML's class is the name of the placemark's folder, else the file name. Placemarks that
+    ''' cannot be converted are told in sWarnings.
+    ''' </summary>
+    Public Function ConvertKMLtoJFL(sKMLorKMZ As String, sJFL As String, ByRef sWarnings As String) As Boolean
+        Try
+            Dim xDoc As XDocument
+            Dim bKMZ As Boolean = sKMLorKMZ.ToUpper.EndsWith(".KMZ")
+            If bKMZ Then
+                Using zip As ZipFile = ZipFile.Read(sKMLorKMZ)
+                    Dim entry As ZipEntry = zip.Entries.FirstOrDefault(Function(z) z.FileName.ToUpper.EndsWith(".KML"))
+                    If entry Is Nothing Then
+                        sWarnings &= "No KML in " & sKMLorKMZ & vbCrLf
+                        Return False
+                    End If
+                    Using ms As New MemoryStream
+                        entry.Extract(ms)
+                        ms.Position = 0
+                        xDoc = XDocument.Load(ms)
+                    End Using
+                End Using
+            Else
+                Using fs As FileStream = File.OpenRead(sKMLorKMZ)
+                    xDoc = XDocument.Load(fs)
+                End Using
+            End If
+            Dim iCount As Integer = 0
+            Using sw As StreamWriter = OpenJFL(sJFL, "")
+                For Each pm As XElement In xDoc.Descendants().Where(Function(x) x.Name.LocalName = "Placemark")
+                    iCount += 1
+                    Dim lstGeoms As New List(Of String)
+                    For Each g As XElement In pm.Descendants().Where(Function(x) x.Name.LocalName = "Point" OrElse x.Name.LocalName = "LineString" OrElse x.Name.LocalName = "outerBoundaryIs")
+                        Dim lstPts As New List(Of dPT3d)
+                        For Each sLngLat As String In Tokens(KMLValue(g, "coordinates"))
+                            lstPts.Add(ToPoint(getCSVFieldN(0, sLngLat, ","), getCSVFieldN(1, sLngLat, ","), True))
+                        Next
+                        If lstPts.Count = 0 Then Continue For
+                        If g.Name.LocalName = "Point" Then lstGeoms.Add(lstPts(0).asWKT()) Else lstGeoms.Add(PolyLinetoWKT(lstPts, g.Name.LocalName = "outerBoundaryIs"))
+                    Next
+                    If lstGeoms.Count = 0 Then
+                        sWarnings &= "Placemark " & iCount & " has no point, line or polygon" & vbCrLf
+                        Continue For
+                    End If
+                    Dim sAttribs As String = mkAttrib("Name", KMLValue(pm, "name", False)) & mkAttrib("Description", KMLValue(pm, "description", False))
+                    For Each d As XElement In pm.Descendants().Where(Function(x) x.Name.LocalName = "Data" OrElse x.Name.LocalName = "SimpleData")
+                        Dim sValue As String = If(d.Name.LocalName = "Data", KMLValue(d, "value"), d.Value)
+                        sAttribs &= mkAttrib(CStr(d.Attribute("name")), sValue)
+                    Next
+                    Dim sClass As String = "Reflect"
+                    If Not bKMZ Then
+                        Dim xFolder As XElement = pm.Ancestors().FirstOrDefault(Function(x) x.Name.LocalName = "Folder")
+                        sClass = If(xFolder Is Nothing, "", KMLValue(xFolder, "name", False))
+                        If sClass = "" Then sClass = FileTitle(sKMLorKMZ)
+                    End If
+                    Dim sFOID As String = CStr(pm.Attribute("id"))
+                    If String.IsNullOrEmpty(sFOID) Then sFOID = iCount.ToString
+                    WriteFeature(sw, sClass, sFOID, lstGeoms, sAttribs)
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            sWarnings &= sKMLorKMZ & ": " & ex.Message & vbCrLf
+            logtofile("ConvertKMLtoJFL " & sKMLorKMZ & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The MX7 panorama CSV: one MX7 point a row, at the LAT and LON columns (WGS84, converted to
+    ''' the GPSCOORDSYS grid) when bLatLng, else at the X/EASTING and Y/NORTHING columns. The row's
+    ''' image ("...\pano_000042.jpg") gives PanoBatch (its path without "_000042.jpg", with "/" for
+    ''' "\") and PanoNum (42), from which frmRate finds the image; the other columns become
+    ''' attributes.
+    ''' </summary>
+    Public Function ConvertMX7toJFL(sPanoCSV As String, sJFL As String, sUser As String, bLatLng As Boolean) As Boolean
+        Try
+            Dim lstRows As List(Of String()) = ReadDelimited(sPanoCSV, ",")
+            If lstRows.Count = 0 Then Return False
+            Dim aNames() As String = lstRows(0)
+            Dim iX, iY As Integer
+            FindXYColumns(aNames, bLatLng, iX, iY)
+            Using sw As StreamWriter = OpenJFL(sJFL, sUser)
+                For iRow As Integer = 1 To lstRows.Count - 1
+                    Dim a() As String = lstRows(iRow)
+                    Dim iImage As Integer = Array.FindIndex(a, Function(s) s.Trim.ToUpper.EndsWith(".JPG"))
+                    If iImage < 0 OrElse iX < 0 Then Continue For
+                    Dim sImage As String = a(iImage).Trim.Replace("\", "/")
+                    sImage = sImage.Substring(0, sImage.LastIndexOf("."))
+                    Dim iNum As Integer = sImage.LastIndexOf("_")
+                    Dim sAttribs As String = mkAttrib("PanoBatch", If(iNum < 0, sImage, sImage.Substring(0, iNum))) & mkAttrib("PanoNum", If(iNum < 0, "", sImage.Substring(iNum + 1)))
+                    For i As Integer = 0 To aNames.Length - 1
+                        If i <> iX AndAlso i <> iY AndAlso i <> iImage Then sAttribs &= mkAttrib(aNames(i), Cell(a, i))
+                    Next
+                    Dim sGeom As String = ToPoint(ToDouble(Cell(a, iX)), ToDouble(Cell(a, iY)), bLatLng).asWKT()
+                    WriteFeature(sw, "MX7", FileTitle(sImage), New List(Of String) From {sGeom}, sAttribs)
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertMX7toJFL " & sPanoCSV & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Cuts every LINESTRING of the JFL into pieces dInterval long along the line (the last piece
+    ''' takes what is left). Each piece keeps the line's record, with FOID "&lt;FOID&gt;-n" and its
+    ''' own _GEOM. Other lines are copied as they are. Returns the number of pieces.
+    ''' </summary>
+    Public Function ConvertJFLtoSegments(sInJFL As String, sOutJFL As String, dInterval As Double) As Integer
+        If dInterval <= 0 Then Return 0
+        Dim iCount As Integer = 0
+        Dim lstLines As List(Of String) = ReadAllLines(sInJFL)
+        Using sw As New StreamWriter(sOutJFL)
+            For Each sLine As String In lstLines
+                Dim sGeom As String = ExtractJSONfield("_GEOM", sLine)
+                If Not sGeom.StartsWith("LINESTRING") Then
+                    sw.WriteLine(sLine)
+                    Continue For
+                End If
+                Dim lst As New List(Of dPT3d)
+                WKTtoPTS(sGeom, lst)
+                ' The distance along the line of each node.
+                Dim dAlong As New List(Of Double) From {0}
+                For i As Integer = 1 To lst.Count - 1
+                    dAlong.Add(dAlong.Last + GetDist(lst(i - 1).X, lst(i - 1).Y, lst(i).X, lst(i).Y))
+                Next
+                Dim dTotal As Double = dAlong.Last
+                Dim sFOID As String = ExtractJSONfield("_FOID", sLine)
+                Dim n As Integer = 0
+                Dim dStart As Double = 0
+                Do While dStart < dTotal - 0.0005
+                    Dim dEnd As Double = Math.Min(dStart + dInterval, dTotal)
+                    Dim lstPiece As New List(Of dPT3d) From {CalcXYDownLine(lst, dStart, 0)}
+                    For i As Integer = 0 To lst.Count - 1
+                        If dAlong(i) > dStart AndAlso dAlong(i) < dEnd Then lstPiece.Add(lst(i))
+                    Next
+                    lstPiece.Add(CalcXYDownLine(lst, dEnd, 0))
+                    n += 1
+                    Dim sPiece As String = ReplaceJSONfield("_GEOM", PolyLinetoWKT(lstPiece, False), sLine)
+                    sw.WriteLine(ReplaceJSONfield("_FOID", sFOID & "-" & n, sPiece))
+                    dStart = dEnd
+                Loop
+                iCount += n
+            Next
+        End Using
+        Return iCount
+    End Function
+
+#End Region
+
+#Region "Records, columns and coordinates"
+
+    ' A new JFL with its job header (the job is the file's name); its folder is made when missing.
+    Friend Shared Function OpenJFL(sJFL As String, sUser As String) As StreamWriter
+        Dim sFolder As String = Path.GetDirectoryName(sJFL.Replace("\"c, Path.DirectorySeparatorChar))
+        If sFolder <> "" Then Directory.CreateDirectory(sFolder)
+        Dim sw As New StreamWriter(sJFL)
+        sw.WriteLine(ExportHelper.mkJobHeader(FileTitle(sJFL), sUser))
+        Return sw
+    End Function
+
+    ' One record a geometry, styled for its class as the K-DB query results are; the parts of a
+    ' multi-part feature get FOIDs "<FOID>-n".
+    Friend Shared Sub WriteFeature(sw As StreamWriter, sClass As String, sFOID As String, lstGeoms As List(Of String), sAttribs As String)
+        Dim sFilterField As String = ""
+        Dim sStyle As String = ExportHelper.FindAppropiateStyle(sClass, sFilterField)
+        For i As Integer = 0 To lstGeoms.Count - 1
+            Dim sID As String = If(lstGeoms.Count > 1, sFOID & "-" & (i + 1), sFOID)
+            Dim sRecord As String = "{" & mkJSONpair("_CLASS", sClass) & "," & mkJSONpair("_FOID", CleanValue(sID)) & "," & mkJSONpair("_GEOM", lstGeoms(i)) & "," & mkJSONpair("_STYLE", sStyle)
+            If sAttribs <> "" Then sRecord &= "," & sAttribs.TrimEnd(","c)
+            sRecord &= "},"
+            If sFilterField <> "" Then ExportHelper.RestyleOnAttribute(sRecord, sFilterField, sClass)
+            sw.WriteLine(sRecord)
+        Next
+    End Sub
+
+    ' Name:"value", with the name made a JFL key and the value freed of quotes and line breaks.
+    Friend Shared Function mkAttrib(sName As String, sValue As String) As String
+        Dim sKey As String = Regex.Replace(If(sName, "").Trim, "[\s{},:""]+", "_")
+        If sKey = "" Then Return ""
+        Return mkJSONpair(sKey, CleanValue(sValue)) & ","
+    End Function
+
+    Private Shared Function CleanValue(sValue As String) As String
+        Return Regex.Replace(If(sValue, "").Replace("""", "'"), "\s*[\r\n]+\s*", " ").Trim
+    End Function
+
+    Private Shared Function FileTitle(sFile As String) As String
+        Return Path.GetFileNameWithoutExtension(sFile.Replace("\"c, "/"c))
+    End Function
+
+    ' Every row of a delimited file, quoted fields allowed.
+    Private Function ReadDelimited(sFile As String, sDelim As String) As List(Of String())
+        Dim lstRows As New List(Of String())
+        Using p As New FileIO.TextFieldParser(sFile)
+            p.SetDelimiters(sDelim)
+            p.HasFieldsEnclosedInQuotes = True
+            Do While Not p.EndOfData
+                lstRows.Add(p.ReadFields())
+            Loop
+        End Using
+        Return lstRows
+    End Function
+
+    Private Function Cell(a() As String, i As Integer) As String
+        If i < 0 OrElse i >= a.Length Then Return ""
+        Return a(i).Trim
+    End Function
+
+    Private Function Tokens(s As String) As String()
+        Return s.Split(New Char() {" "c, vbTab, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    ' The first column whose name is one of the alternatives (a regular expression), ignoring case.
+    Private Function FindColumn(aNames() As String, sAlternatives As String) As Integer
+        If sAlternatives = "" Then Return -1
+        Return Array.FindIndex(aNames, Function(s) Regex.IsMatch(s.Trim, "^(" & sAlternatives & ")$", RegexOptions.IgnoreCase))
+    End Function
+
+    ' The easting and northing columns, or the latitude and longitude columns when bLatLng.
+    Private Function FindXYColumns(aNames() As String, bLatLng As Boolean, ByRef iX As Integer, ByRef iY As Integer) As Boolean
+        iX = FindColumn(aNames, If(bLatLng, "LON|LNG|LONG|LONGITUDE", "X|E|EAST|EASTING"))
+        iY = FindColumn(aNames, If(bLatLng, "LAT|LATITUDE", "Y|N|NORTH|NORTHING"))
+        Return iX >= 0 AndAlso iY >= 0
+    End Function
+
+    ' The text of a child element (or of a descendant when bDeep), whatever its namespace.
+    Private Function KMLValue(x As XElement, sName As String, Optional bDeep As Boolean = True) As String
+        Dim lst As IEnumerable(Of XElement) = If(bDeep, x.Descendants(), x.Elements())
+        Dim xFound As XElement = lst.FirstOrDefault(Function(e) e.Name.LocalName = sName)
+        Return If(xFound Is Nothing, "", xFound.Value.Trim)
+    End Function
+
+    Private Function DXFValue(ent As List(Of KeyValuePair(Of Integer, String)), iCode As Integer) As String
+        For Each kv In ent
+            If kv.Key = iCode Then Return kv.Value
+        Next
+        Return ""
+    End Function
+
+    ' The converter is built once, from GPSCOORDSYS, as the rest of the program builds it.
+    Private _coordConv As DesktopCoordSysConverter
+
+    ' A grid point; bLatLng: dX and dY are WGS84 longitude and latitude, converted to the
+    ' GPSCOORDSYS grid.
+    Private Function ToPoint(dX As Double, dY As Double, bLatLng As Boolean) As dPT3d
+        If Not bLatLng Then Return New dPT3d(dX, dY, 0)
+        If _coordConv Is Nothing Then
+            _coordConv = New DesktopCoordSysConverter(GetMyDaldarixFolder() & "\Resources\" & GetConfigSetting("GPSCOORDSYS") & ".DAT")
+        End If
+        Dim dE, dN, dZ As Double
+        _coordConv.LatLngAlttoENZ(dY, dX, 100, dE, dN, dZ)
+        Return New dPT3d(dE, dN, 0)
+    End Function
+
+#End Region
+
+End Class

@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Builds and starts the program under Xvfb (display :99 unless DISPLAY is set), with a data root
 # that has DesktopData/K-DB.sqlite made from K-DB.sql. DATAROOT picks the data root (default: the
-# program's own default, <My Documents>/Daldarix; Mono's My Documents is $HOME).
+# program's own default, <My Documents>/Daldarix; Mono's My Documents is $HOME). It also starts the
+# servers that stand for the cloud folder and the tracker service (see README).
 set -eu
 top=$(cd "$(dirname "$0")" && pwd)
 export MONO_IOMAP=all
@@ -15,4 +16,16 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1400x900x24 >/dev/null 2>&1 & sleep 1; }
 fi
-cd "$app" && exec mono fenneDex.exe
+# The cloud folder's FTP server and the tracker stand-in (stubs/servers.sh, in <data root>/Servers),
+# stopped when the program ends, and the settings that point at them.
+servers="$root/Servers"
+bash "$top/stubs/servers.sh" stop "$servers"
+bash "$top/stubs/servers.sh" start "$servers"
+trap 'bash "$top/stubs/servers.sh" stop "$servers"' EXIT
+cfg="$root/K-DesktopConfig.TXT"
+touch "$cfg"
+for kv in FTPHOST=127.0.0.1 FTPPORT="${CLOUDFTPPORT:-2121}" FTPUSER=fenne FTPPASSWORD=dex TRACKERSERVER="http://127.0.0.1:${TRACKERPORT:-8090}"; do
+  sed -i "/^${kv%%=*}:/d" "$cfg"
+  echo "${kv%%=*}:\"${kv#*=}\"," >>"$cfg"
+done
+cd "$app" && mono fenneDex.exe

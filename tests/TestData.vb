@@ -21,6 +21,28 @@ Public Module TestData
         Return sRoot
     End Function
 
+    ' Points the config at the servers that stubs/servers.sh starts on this machine (.ci/run starts
+    ' them): FTP and SFTP for the cloud folder, and the tracker stand-in. The ports come from
+    ' CLOUDFTPPORT, CLOUDSFTPPORT and TRACKERPORT; the result is their folder, CLOUDSERVERS, which
+    ' holds Cloud, Mailbox and positions.csv.
+    Public Function UseTestServers() As String
+        pelritoUtils.SetConfigSetting("FTPHOST", "127.0.0.1")
+        pelritoUtils.SetConfigSetting("FTPPORT", EnvOr("CLOUDFTPPORT", "2121"))
+        pelritoUtils.SetConfigSetting("FTPUSER", "fenne")
+        pelritoUtils.SetConfigSetting("FTPPASSWORD", "dex")
+        pelritoUtils.SetConfigSetting("SFTPHOST", "127.0.0.1")
+        pelritoUtils.SetConfigSetting("SFTPPORT", EnvOr("CLOUDSFTPPORT", "2222"))
+        pelritoUtils.SetConfigSetting("SFTPUSER", "fdxcloud")
+        pelritoUtils.SetConfigSetting("SFTPPASSWORD", "dex")
+        pelritoUtils.SetConfigSetting("TRACKERSERVER", "http://127.0.0.1:" & EnvOr("TRACKERPORT", "8090"))
+        Return EnvOr("CLOUDSERVERS", "/tmp/fdx-servers")
+    End Function
+
+    Private Function EnvOr(sName As String, sDefault As String) As String
+        Dim s As String = Environment.GetEnvironmentVariable(sName)
+        Return If(String.IsNullOrEmpty(s), sDefault, s)
+    End Function
+
     Public Sub CloseAllForms()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()

@@ -434,10 +434,26 @@ Public Module pelritoUtils
         Return (lHash Mod 10000).ToString("0000")
     End Function
 
-    ' Opens a new message in the mail program; the body marks line breaks with \n.
+    ' Sends the message through the tracker service; the body marks line breaks with \n.
     Public Sub CreateEmailMessage(sTo As String, sSubject As String, sBody As String)
-        StartNewApp("mailto:" & sTo & "?subject=" & Uri.EscapeDataString(sSubject) & "&body=" & Uri.EscapeDataString(sBody.Replace("\n", vbCrLf)), "", False, False, False)
+        SendTrackerEmail(sTo, sSubject, sBody.Replace("\n", vbCrLf))
     End Sub
+
+    ' The program's one mail path: a request to the tracker service's kmobileEmail (TRACKERSERVER).
+    ' False when the service cannot be reached.
+    Public Function SendTrackerEmail(sRecip As String, sTitle As String, sBody As String) As Boolean
+        Dim sURL As String = GetConfigSetting("TRACKERSERVER") & "/Tracker/kmobileEmail?msgId=" & Now.Ticks &
+            "&sRecipient=" & Uri.EscapeDataString(sRecip) & "&sTitle=" & Uri.EscapeDataString(sTitle) & "&sBody=" & Uri.EscapeDataString(sBody)
+        Try
+            Using client As New Net.WebClient()
+                client.DownloadString(sURL)
+            End Using
+            Return True
+        Catch ex As Exception
+            logtofile("Mail to " & sRecip & " not sent: " & ex.Message)
+            Return False
+        End Try
+    End Function
 
 #End Region
 

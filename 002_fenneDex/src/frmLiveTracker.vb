@@ -55,7 +55,7 @@ Public Class frmLiveTracker
 
     Private Sub RequestLatestLocation(sDevice As String)
         Dim client As WebClient = New WebClient()
-        Dim sURL As String = "http://tracker.example"
+        Dim sURL As String = GetConfigSetting("TRACKERSERVER")
         sURL &= "/Tracker/ixvetorRequestLatestLocation?"
         sURL &= "company=" & _sCompany & "&device=" & sDevice
 
@@ -86,7 +86,7 @@ Public Class frmLiveTracker
     End Sub
     Private Sub RequestDailyTrack(sDevice As String, dtDate As Date)
         Dim client As WebClient = New WebClient()
-        Dim sURL As String = "http://tracker.example"
+        Dim sURL As String = GetConfigSetting("TRACKERSERVER")
         Dim bOK() As Byte = Nothing
         sURL &= "/Tracker/ixvetorRequestDailyTrack?"
         sURL &= "company=" & _sCompany & "&device=" & sDevice & "&dtDateOfInterest=" & StandardURLDate(dtDate)

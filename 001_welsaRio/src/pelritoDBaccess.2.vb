@@ -109,7 +109,7 @@ Partial Public Class pelritoDBaccess
             sWHERE &= "username='" & Replace(sUser, "'", "''") & "' AND "
         End If
         If sJOB <> "" Then
-            sWHERE &= "job='" & Replace(sJOB, "'", "''") & "' AND "
+            sWHERE &= "job=@p0 AND "
         End If
         If bOnlyNotExported = True Then
             If sFile.Contains("BRIRERA") Then
@@ -125,7 +125,7 @@ Partial Public Class pelritoDBaccess
         If Connect() = False Then
             Return -1
         End If
-        If _pelritoCN.initReader(sSQL) = False Then
+        If _pelritoCN.initReader(sSQL, sJOB) = False Then
             Return -1
         End If
 

@@ -37,16 +37,23 @@ Partial Public Class pelritoDBaccess
             End If
         End Sub
 
-        Public Function initReader(sSQL As String) As Boolean
+        ' Values for @p0, @p1 ... in the SQL come in aParams.
+        Public Function initReader(sSQL As String, ParamArray aParams() As Object) As Boolean
             Try
                 If _bLITE = True Then
                     If sSQL.Contains("TOP 1") Then
                         sSQL = sSQL.Replace("TOP 1", "") & " LIMIT 1"
                     End If
                     _cmdLITE = New SQLite.SQLiteCommand(sSQL, _cnLITE)
+                    For i As Integer = 0 To aParams.Length - 1
+                        _cmdLITE.Parameters.AddWithValue("@p" & i, aParams(i))
+                    Next
                     _readerLITE = _cmdLITE.ExecuteReader()
                 Else
                     _cmd = New OleDbCommand(sSQL, _cn)
+                    For i As Integer = 0 To aParams.Length - 1
+                        _cmd.Parameters.AddWithValue("@p" & i, aParams(i))
+                    Next
                     _reader = _cmd.ExecuteReader()
                 End If
             Catch ex As Exception

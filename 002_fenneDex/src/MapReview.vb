@@ -42,6 +42,7 @@ Public Class MapReview
         SplitContainer.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         picMap.Dock = DockStyle.Fill
         SplitContainer.Panel2Collapsed = True
+        InitTools()
     End Sub
 
 #Region "Open job and query"
@@ -159,6 +160,7 @@ Public Class MapReview
 
     Private Sub picMap_Paint(sender As Object, e As PaintEventArgs) Handles picMap.Paint
         If _bmpMap IsNot Nothing Then e.Graphics.DrawImageUnscaled(_bmpMap, 0, 0)
+        PaintTools(e.Graphics)
     End Sub
 
     Private Sub picMap_Resize(sender As Object, e As EventArgs) Handles picMap.Resize
@@ -176,11 +178,13 @@ Public Class MapReview
         If mouse IsNot Nothing AndAlso mouse.Button <> MouseButtons.Left Then Exit Sub
         Dim pt As Point = picMap.PointToClient(Control.MousePosition)
         If mouse IsNot Nothing Then pt = mouse.Location
+        If ToolClick(pt.X, pt.Y) Then Exit Sub
         SelectAt(pt.X, pt.Y)
     End Sub
 
-    ' A double click zooms in on the point.
+    ' A double click ends the line or area being made, else zooms in on the point.
     Private Sub picMap_DoubleClick(sender As Object, e As EventArgs) Handles picMap.DoubleClick
+        If ToolDoubleClick() Then Exit Sub
         Dim pt As Point = picMap.PointToClient(Control.MousePosition)
         _myMap.PanAndZoom(pt.X, pt.Y, 2)
         Redraw()
@@ -219,6 +223,7 @@ Public Class MapReview
         SplitContainer.Panel2Collapsed = False
         lblclass.Text = f.sCLASS
         lblSelectedFoid.Text = f.sFOID
+        Button2.Visible = isRatingSegment(f)
         Dim sRecord As String = f.GetFullSourceData()
         myDataEntry.ShowFeature(f.sCLASS, sRecord)
         Dim sLibrary As String = kmtUtils.GetMyDaldarixDesktopImageLibraryFolder()

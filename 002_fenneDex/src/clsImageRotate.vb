@@ -66,14 +66,15 @@ Public Class clsImageRotate
         Dim updateExifData As Boolean = True
         Dim imageFormat As ImageFormat = ImageFormat.Jpeg
 
-        Dim img As Bitmap = New Bitmap(sourceFilePath)
+        ' GDI+ takes the path as it is, so its separators are the platform's.
+        Dim img As Bitmap = New Bitmap(sourceFilePath.Replace("\"c, Path.DirectorySeparatorChar))
 
         Dim rotateFlipType As RotateFlipType = RotateImageByExifOrientationData(img, updateExifData)
         If (rotateFlipType = RotateFlipType.RotateNoneFlipNone) Then
             img.Dispose()
             Return False
         End If
-        img.Save(targetFilePath, imageFormat)
+        img.Save(targetFilePath.Replace("\"c, Path.DirectorySeparatorChar), imageFormat)
         img.Dispose()
 
         Return True

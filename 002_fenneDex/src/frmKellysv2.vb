@@ -903,6 +903,8 @@ Public Class frmKellysv2
 
         Dim files() As String = System.IO.Directory.GetFiles(sFolder, "*.JFL")
         For Each sJFL In files
+            ' The combined file sits in the root that is scanned; it is not read into itself.
+            If sJFL.Replace("\", "/") = sCombinedJFL.Replace("\", "/") Then Continue For
             Dim sREAD As String = System.IO.File.ReadAllText(sJFL)
             System.IO.File.AppendAllText(sCombinedJFL, sREAD)
         Next

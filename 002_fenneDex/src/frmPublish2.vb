@@ -20,7 +20,7 @@ Public Class frmPublish2
         AddProgressMsg("Zipping " & sFeature)
 
         '++ VV3.8.3 - add prefix to filename with company name
-        Dim sCompany As String = gartedorTracker.kmtUtils.GetConfigSetting("COMPANY").ToUpper
+        Dim sCompany As String = kmtUtils.GetConfigSetting("COMPANY").ToUpper
         Dim sZipPackage As String = sTempSHPFolder & "\" & sFeature & "-Package.ZIP"
 
         Try
@@ -35,7 +35,7 @@ Public Class frmPublish2
                 Dim sNewName As String = IO.Path.GetDirectoryName(s) & "\" & sCompany & "-" & IO.Path.GetFileName(s)
                 ' Files stay renamed on disk, so a second pass for the same feature would no
                 ' longer match them.
-                gartedorTracker.kmtUtils.RenameFile(s, sNewName)
+                kmtUtils.RenameFile(s, sNewName)
                 myZip.AddFile(sNewName, "\")
 
             Next
@@ -58,7 +58,7 @@ Public Class frmPublish2
         End If
 
         ' --- Start FTP transfers of All files  ---
-        Dim ftp As New gartedorTracker.kmtIFTP
+        Dim ftp As New kmtIFTP
         AddHandler ftp.eProgressMessage, AddressOf FTPprogress
         AddHandler ftp.eErrorMessage, AddressOf FTPprogress
         ftp.ReadConfigFromSettings()
@@ -107,11 +107,11 @@ Public Class frmPublish2
 
         '++ GPLv03 2019-20
         AddProgressMsg("Exporting..")
-        Dim sJFLfilename As String = gartedorTracker.kmtUtils.GetConfigSetting("CURRENTJOB")
-        Dim sExportFolder = gartedorTracker.kmtUtils.GetMyDaldarixDesktopDataFolder & "\OutboxStagingArea\DataPackages"
+        Dim sJFLfilename As String = kmtUtils.GetConfigSetting("CURRENTJOB")
+        Dim sExportFolder = kmtUtils.GetMyDaldarixDesktopDataFolder & "\OutboxStagingArea\DataPackages"
         IO.Directory.CreateDirectory(sExportFolder)
         ' Empties the staging folder so files from an earlier run are not packed or sent again.
-        gartedorTracker.kmtUtils.DeleteFiles(sExportFolder, "*.*")
+        kmtUtils.DeleteFiles(sExportFolder, "*.*")
         Dim oSHP As New fenneDex.JFLtoSHP
         Dim iOut As Integer = oSHP.ConvertJFLtoSHP(sJFLfilename, sExportFolder, True)
         oSHP = Nothing
@@ -128,7 +128,7 @@ Public Class frmPublish2
             If chkedFeatures.GetItemCheckState(i) <> CheckState.Unchecked Then
                 ZipSHPComponets(sExportFolder, ss)
             Else
-                gartedorTracker.kmtUtils.DeleteFiles(sExportFolder, ss & ".*")
+                kmtUtils.DeleteFiles(sExportFolder, ss & ".*")
             End If
         Next
 
@@ -152,7 +152,7 @@ Public Class frmPublish2
 
     Private Sub frmPublish2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '--- Build the list of features in the export range ---
-        Dim sJFL As String = gartedorTracker.kmtUtils.GetConfigSetting("CURRENTJOB")
+        Dim sJFL As String = kmtUtils.GetConfigSetting("CURRENTJOB")
         Dim ex As New ExportHelper
         ' Each item's text is the feature name that later matches the exported file names.
         Dim list As System.Collections.Generic.List(Of ExportHelper.ClassSummaryType) = ex.ExtractClassList(sJFL)

@@ -1,4 +1,4 @@
-Public Class frmfeatureSelect
+Public Class frmfeatureSelect2
     ' results of this form
     Private _r As String = ""
     Private _sFixedSizes As String = "None , 1.5x2.5 , 1x2 , 2x4 , 3x4 , 3x5 , 10x20"

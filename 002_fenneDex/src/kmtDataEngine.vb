@@ -52,8 +52,9 @@ Public Module kmtDataEngine
         Return sLast
     End Function
 
-    ' Reads every feature (a line with a _CLASS) of the job and makes it the current job.
-    Public Function LoadJobFeatures(sJFL As String) As List(Of kmtFeature)
+    ' Reads every feature (a line with a _CLASS) of the job and makes it the current job (a
+    ' background's tile is not).
+    Public Function LoadJobFeatures(sJFL As String, Optional bCurrentJob As Boolean = True) As List(Of kmtFeature)
         Dim lst As New List(Of kmtFeature)
         Dim aBytes() As Byte = File.ReadAllBytes(sJFL)
         Dim iStart As Integer = 0
@@ -65,7 +66,7 @@ Public Module kmtDataEngine
             If sClass <> "" Then lst.Add(NewFeature(sLine, sClass, sJFL, iStart))
             iStart = iEnd + 1
         Loop
-        kmtUtils.SetConfigSetting("CURRENTJOB", sJFL)
+        If bCurrentJob Then kmtUtils.SetConfigSetting("CURRENTJOB", sJFL)
         Return lst
     End Function
 

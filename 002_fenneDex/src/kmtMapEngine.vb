@@ -59,7 +59,10 @@ Public Class kmtMapEngine
     ' Fits all features in the view with a margin; a single point keeps one unit a pixel.
     Public Sub ZoomToExtents()
         If lstFeatures.Sum(Function(f) f.NodeList.Count) = 0 Then Exit Sub
-        Dim r As kmtMaths.dRECT3d = GetExtents()
+        ZoomToRect(GetExtents())
+    End Sub
+
+    Public Sub ZoomToRect(r As kmtMaths.dRECT3d)
         _dCentreX = (r.pLL.X + r.pUR.X) / 2
         _dCentreY = (r.pLL.Y + r.pUR.Y) / 2
         _dScale = Math.Max((r.pUR.X - r.pLL.X) / _iWidth, (r.pUR.Y - r.pLL.Y) / _iHeight) * 1.2
@@ -127,6 +130,7 @@ Public Class kmtMapEngine
         Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
             g.SmoothingMode = SmoothingMode.AntiAlias
+            DrawBackgrounds(g)
             For Each iType As Integer In {3, 2, 1}
                 For Each f As kmtFeature In lstFeatures.Where(Function(x) x.iFeaturetype = iType AndAlso Not isClassSuppressed(x.sCLASS))
                     DrawFeature(g, f)

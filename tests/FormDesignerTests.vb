@@ -84,6 +84,30 @@ Public Class FormDesignerTests
     End Sub
 
     <Fact>
+    Public Sub F2_FormsArePublishedPackagedOrLooseAndRetrieved()
+        NewDataRoot()
+        Dim sCloudForms As String = UseTestServers() & "/Cloud/Forms"
+        If Directory.Exists(sCloudForms) Then Directory.Delete(sCloudForms, True)
+        Dim sFolder As String = pelritoUtils.GetMyDaldarixFormsFolder()
+        File.WriteAllText(sFolder & "/Gully.JSN", "{FeatureType:""Point""},")
+        File.WriteAllText(sFolder & "/JOBCARD.JSN", "{FeatureType:""None""},")
+        Dim v As viewFormDesigner = ShowDesigner()
+
+        For Each sPackaged As String In {"1", "0"}
+            pelritoUtils.SetConfigSetting("PACKAGEDFORMS", sPackaged)
+            Assert.Equal(2, v.PublishForms())
+            Dim aCloud() As String = Directory.GetFiles(sCloudForms).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray
+            Assert.Equal(If(sPackaged = "1", {"Forms.zip"}, {"Gully.JSN", "JOBCARD.JSN"}), aCloud)
+            pelritoUtils.DeleteFiles(sFolder, "*.JSN")
+            Assert.Equal(2, v.RetrieveForms())
+            Assert.Equal("{FeatureType:""Point""},", File.ReadAllText(sFolder & "/Gully.JSN"))
+            Assert.Equal("{FeatureType:""None""},", File.ReadAllText(sFolder & "/JOBCARD.JSN"))
+            Directory.Delete(sCloudForms, True)
+        Next
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub F3_TheWordTemplateIsMadeAndAnEditedDataSourceIsKept()
         NewDataRoot()
         Dim v As New viewFormDesigner

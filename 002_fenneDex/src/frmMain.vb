@@ -5,6 +5,7 @@ Public Class frmMain
     Private Const TERMSVERSION As Integer = 1
 
     Private _fTransition As New frmTransisition
+    Friend WithEvents viewMap As New MapReview
 
     Friend WithEvents vFormDesigner As New viewFormDesigner
 
@@ -20,6 +21,8 @@ Public Class frmMain
             End If
         End If
 
+        AddView("Map", viewMap)
+        viewMap.myInit()
         AddView("Form Designer", vFormDesigner)
 
         ToolTips.AddToolTIps(sender)
@@ -31,6 +34,10 @@ Public Class frmMain
         cView.Dock = DockStyle.Fill
         tp.Controls.Add(cView)
         tabViews.TabPages.Add(tp)
+    End Sub
+
+    Private Sub viewMap_eSetOpenJobCaption(sCaption As String) Handles viewMap.eSetOpenJobCaption
+        Me.Text = "Daldarix Desktop" & If(sCaption = "", "", " - " & sCaption)
     End Sub
 
     Private Sub tabViews_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles tabViews.Selecting

@@ -859,7 +859,7 @@ Partial Public Class viewFormDesigner
         For Each sRemote As String In lst
             Dim sName As String = IO.Path.GetFileName(sRemote.Replace("\", "/"))
             Dim sLocal As String = If(sName.ToUpper.EndsWith(".ZIP"), kmtUtils.GetTempFolder(), sFolder) & "\" & sName
-            If Not ftp.RetrieveFromFTP(CLOUDFORMSFOLDER & sName, sLocal, False) Then
+            If Not ftp.RetrieveFromFTP(sRemote, sLocal, False) Then
                 ftp.connect(False)
                 Return -1
             End If

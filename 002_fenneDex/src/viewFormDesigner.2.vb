@@ -31,6 +31,8 @@ Partial Public Class viewFormDesigner
         txtChildren.Text = ""
         ' Clearing the field type fires its change handler, which hides all option panels.
         cboFieldType.SelectedIndex = -1
+        ' Clearing the feature type empties the style list, so no Bitmap entry of the last form stays.
+        cboFeatureType.SelectedIndex = -1
         gridFields.Enabled = True
         ' Attribute names from the previous form must not stay offered for colouring.
         cboColorByAttrib.Items.Clear()

@@ -514,6 +514,15 @@ Partial Public Class pelritoDBaccess
         Return True
     End Function
 
+    Public Function DeleteInactiveUsers() As Integer
+        If Connect() = False Then
+            Return 0
+        End If
+        Dim iRows As Integer = _pelritoCN.ExecuteNonQuery("DELETE FROM tblUsers WHERE UserActive=@p0", 0)
+        _pelritoCN.Close()
+        Return iRows
+    End Function
+
     Public Function GetJobList(iFilter As Integer) As List(Of String)
         Dim lstResult As New List(Of String)
         Dim sSQL As String = "SELECT JobName,UserName,JobStatus FROM tbljobs"

@@ -237,12 +237,19 @@ Partial Public Class pelritoDBaccess
             End If
         End Sub
 
-        Public Function ExecuteNonQuery(sSQL As String) As Integer
+        ' Values for @p0, @p1 ... in the SQL come in aParams.
+        Public Function ExecuteNonQuery(sSQL As String, ParamArray aParams() As Object) As Integer
             If _bLITE Then
                 Dim cmd As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(sSQL, _cnLITE)
+                For i As Integer = 0 To aParams.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, aParams(i))
+                Next
                 Return cmd.ExecuteNonQuery()
             Else
                 Dim cmd As OleDbCommand = New OleDbCommand(sSQL, _cn)
+                For i As Integer = 0 To aParams.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, aParams(i))
+                Next
                 Return cmd.ExecuteNonQuery
             End If
         End Function

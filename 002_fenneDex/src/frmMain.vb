@@ -6,6 +6,7 @@ Public Class frmMain
 
     Private _fTransition As New frmTransisition
     Friend WithEvents viewMap As New MapReview
+    Friend WithEvents viewSetting As New viewSettings
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -21,6 +22,8 @@ Public Class frmMain
 
         AddView("Map", viewMap)
         viewMap.myInit()
+        AddView("Settings", viewSetting)
+        viewSetting.MyInit()
 
         ToolTips.AddToolTIps(sender)
 

@@ -705,4 +705,184 @@ Partial Public Class viewSettings
 
     End Sub
 
+    Private Sub ChkCommitGPSTracks_CheckedChanged(sender As Object, e As EventArgs) Handles ChkCommitGPSTracks.CheckedChanged
+
+    End Sub
+
+    Private Sub GroupBox3_Enter(sender As Object, e As EventArgs) Handles GroupBox3.Enter
+
+    End Sub
+
+    Private Sub cboDOCXCombineRelations_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboDOCXCombineRelations.SelectedIndexChanged
+
+    End Sub
+
+    Private Sub chkAddAssignmentsToInbox_CheckedChanged(sender As Object, e As EventArgs) Handles chkAddAssignmentsToInbox.CheckedChanged
+
+    End Sub
+
+    Private Sub chkAutomatedServer_CheckedChanged(sender As Object, e As EventArgs) Handles chkAutomatedServer.CheckedChanged
+
+    End Sub
+
+    Private Sub chkCloudSync_CheckedChanged(sender As Object, e As EventArgs) Handles chkCloudSync.CheckedChanged
+
+    End Sub
+
+    Private Sub chkCommitOnlyEdits_CheckedChanged(sender As Object, e As EventArgs) Handles chkCommitOnlyEdits.CheckedChanged
+
+    End Sub
+
+    Private Sub chkDOCXOverwriteWarning_CheckedChanged(sender As Object, e As EventArgs) Handles chkDOCXOverwriteWarning.CheckedChanged
+
+    End Sub
+
+    Private Sub chkDateTimes_CheckedChanged(sender As Object, e As EventArgs) Handles chkDateTimes.CheckedChanged
+
+    End Sub
+
+    Private Sub chkEmailAssignments_CheckedChanged(sender As Object, e As EventArgs) Handles chkEmailAssignments.CheckedChanged
+
+    End Sub
+
+    Private Sub chkEmailOnReceive_CheckedChanged(sender As Object, e As EventArgs) Handles chkEmailOnReceive.CheckedChanged
+
+    End Sub
+
+    Private Sub chkFeatureControlledExport_CheckedChanged(sender As Object, e As EventArgs) Handles chkFeatureControlledExport.CheckedChanged
+
+    End Sub
+
+    Private Sub chkHostPhotos_CheckedChanged(sender As Object, e As EventArgs) Handles chkHostPhotos.CheckedChanged
+
+    End Sub
+
+    Private Sub chkLogVerbose_CheckedChanged(sender As Object, e As EventArgs) Handles chkLogVerbose.CheckedChanged
+
+    End Sub
+
+    Private Sub chkLoginReq_CheckedChanged(sender As Object, e As EventArgs) Handles chkLoginReq.CheckedChanged
+
+    End Sub
+
+    Private Sub chkOSMM_CheckedChanged(sender As Object, e As EventArgs) Handles chkOSMM.CheckedChanged
+
+    End Sub
+
+    Private Sub chkOSMM_MouseClick(sender As Object, e As MouseEventArgs) Handles chkOSMM.MouseClick
+
+    End Sub
+
+    Private Sub chkSFTP_CheckedChanged(sender As Object, e As EventArgs) Handles chkSFTP.CheckedChanged
+
+    End Sub
+
+    Private Sub txtCSVfeature_TextChanged(sender As Object, e As EventArgs) Handles txtCSVfeature.TextChanged
+
+    End Sub
+
+    Private Sub txtCompany_TextChanged(sender As Object, e As EventArgs) Handles txtCompany.TextChanged
+
+    End Sub
+
+    Private Sub txtCompany_LostFocus(sender As Object, e As EventArgs) Handles txtCompany.LostFocus
+
+    End Sub
+
+    Private Sub txtKey_TextChanged(sender As Object, e As EventArgs) Handles txtKey.TextChanged
+
+    End Sub
+
+    Private Sub txtKey_LostFocus(sender As Object, e As EventArgs) Handles txtKey.LostFocus
+
+    End Sub
+
+    Private Sub txtPrintRes_TextChanged(sender As Object, e As EventArgs) Handles txtPrintRes.TextChanged
+
+    End Sub
+
+    Private Sub cboProjectionsMapinfo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProjectionsMapinfo.SelectedIndexChanged
+        ' The CoordSys line of the chosen Resources\<name>.mif becomes the MID/MIF header.
+        Dim sMIF As String = pelritoUtils.GetMyDaldarixFolder() & "\Resources\" & cboProjectionsMapinfo.Text & ".mif"
+        For Each sLine As String In pelritoUtils.ReadAllLines(sMIF)
+            If sLine.Trim.ToUpper.StartsWith("COORDSYS") Then
+                txtMidMifHeader.Text = sLine.Trim
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub chkLoginReq_MouseClick(sender As Object, e As MouseEventArgs) Handles chkLoginReq.MouseClick
+        ' Only a click writes or deletes the marker; LoadSettings setting the box does not.
+        LoginRequiredMarker(IIf(chkLoginReq.Checked, 1, 0))
+    End Sub
+
+    Private Sub lnkBackroundManagement_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkBackroundManagement.LinkClicked
+        ' One matrix column for each active user.
+        Dim sUsers As String = ""
+        For Each u As pelritoDBaccess.clsUser In New pelritoDBaccess("").GetUserList(False)
+            sUsers &= u.sName & ","
+        Next
+        Dim oForm As New frmDeviceManagement
+        oForm.LoadUsers(pelritoUtils.GetConfigSetting("COMPUTERUSERNAME"), sUsers)
+        oForm.ShowMapManagerment()
+        oForm.ShowDialog()
+    End Sub
+
+    Private Sub lnkCloseLicReset_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkCloseLicReset.LinkClicked
+        txtResetPassword.Text = ""
+        groupLicenseReset.Visible = False
+    End Sub
+
+    Private Sub lnkDeleteInactiveUsers_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkDeleteInactiveUsers.LinkClicked
+        If lblNoAccessWarning.Visible Then Exit Sub
+        If MessageBox.Show("Delete every inactive user?", "Users", MessageBoxButtons.YesNo) <> DialogResult.Yes Then Exit Sub
+        DeleteInactiveUsers()
+    End Sub
+
+    Friend Sub DeleteInactiveUsers()
+        Dim oDBaccess As New pelritoDBaccess("")
+        oDBaccess.DeleteInactiveUsers()
+        LoadUsersCombo()
+    End Sub
+
+    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
+        Dim oForm As New frmManualLicenseRequest
+        If RequestKey(oForm) Then
+            MessageBox.Show("A Private Key has been requested for " & txtCompany.Text)
+        Else
+            oForm.ShowDialog()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Mails the key request through the tracker service. False when it is not sent (refused or
+    ''' unreachable); oManual then holds the same request to be sent by hand.
+    ''' </summary>
+    Friend Function RequestKey(oManual As frmManualLicenseRequest) As Boolean
+        oManual.myInit(txtCompany.Text, txtKey.Text, txtLicenseEmailAddress.Text)
+        Return pelritoUtils.SendTrackerEmail("licenses@vendor.example", "K-Console Key Request", oManual.txtLicDetails.Text)
+    End Function
+
+    Private Sub lnkResetLic_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkResetLic.LinkClicked
+        ' No reset password or reset count exists here, so no key is reset.
+        MessageBox.Show("Emergency key reset refused. Use Request Key for a new key.")
+    End Sub
+
+    Private Sub lnkMessage_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkMessage.LinkClicked
+        Dim sMsg As String = InputBox("Message to " & cboUsers.Text, "Send Message")
+        If sMsg = "" Then Exit Sub
+        If Not SendUserMessage(sMsg) Then MessageBox.Show("The message to " & cboUsers.Text & " was not sent")
+    End Sub
+
+    ' The message goes to the selected user's e-mail address through the tracker service.
+    Friend Function SendUserMessage(sMsg As String) As Boolean
+        Return pelritoUtils.SendTrackerEmail(txtUserEmail.Text, "K-Console Message", sMsg)
+    End Function
+
+    Private Sub myWebBrowser_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles myWebBrowser.DocumentCompleted
+        ' SendHTTPEmail brought the browser to the front; the page is in, so it goes back.
+        myWebBrowser.SendToBack()
+    End Sub
+
 End Class

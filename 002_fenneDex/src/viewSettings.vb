@@ -16,7 +16,7 @@ Partial Public Class viewSettings
     Friend WithEvents chkQUICKJFLDRAG As System.Windows.Forms.CheckBox
     Friend WithEvents lnkDeleteInactiveUsers As System.Windows.Forms.LinkLabel
 
-    Private Sub viewSettings_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub viewSettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
 
         AddToolTIps(sender)
@@ -374,8 +374,8 @@ Partial Public Class viewSettings
 
         ' This can only tick the box. Any other value leaves the checkbox in whatever state it
         ' already had.
-        If GetConfigSetting("ELTAREL") = "1" Then
-            chkELTAREL.Checked = True
+        If GetConfigSetting("MGISS") = "1" Then
+            chkMGISS.Checked = True
         End If
 
         ' The lists are filled before their saved names are assigned below, so each saved name can
@@ -565,7 +565,7 @@ Partial Public Class viewSettings
 
         cboSRID.Text = GetConfigSetting("SRID")
 
-        txtMapping.Text = GetSetting("ALTERNATIVEFOLDER", getMyDaldarixFolder() & "\K-OVERLAY.TXT", -1)
+        txtMapping.Text = pelritoUtils.GetSetting("ALTERNATIVEFOLDER", getMyDaldarixFolder() & "\K-OVERLAY.TXT", -1)
 
         mkBrowserCompatible()
 

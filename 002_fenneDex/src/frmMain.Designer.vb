@@ -28,14 +28,14 @@ Partial Class frmMain
         Me.tabViews.Location = New System.Drawing.Point(0, 0)
         Me.tabViews.Name = "tabViews"
         Me.tabViews.SelectedIndex = 0
-        Me.tabViews.Size = New System.Drawing.Size(1264, 761)
+        Me.tabViews.Size = New System.Drawing.Size(1180, 700)
         Me.tabViews.TabIndex = 0
         '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1264, 761)
+        Me.ClientSize = New System.Drawing.Size(1180, 700)
         Me.Controls.Add(Me.tabViews)
         Me.Name = "frmMain"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen

@@ -6,9 +6,9 @@ Public Class FormDesignerTests
     Private Function ShowDesigner() As viewFormDesigner
         Dim f As New frmMain
         f.Show()
-        f.tabViews.SelectedTab = CType(f.vFormDesigner.Parent, TabPage)
+        f.tabViews.SelectedTab = CType(f.viewForms.Parent, TabPage)
         Application.DoEvents()
-        Return f.vFormDesigner
+        Return f.viewForms
     End Function
 
     <Fact>

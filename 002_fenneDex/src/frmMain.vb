@@ -6,8 +6,8 @@ Public Class frmMain
 
     Private _fTransition As New frmTransisition
     Friend WithEvents viewMap As New MapReview
-
-    Friend WithEvents vFormDesigner As New viewFormDesigner
+    Friend WithEvents viewSetting As New viewSettings
+    Friend WithEvents viewForms As New viewFormDesigner
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -23,7 +23,9 @@ Public Class frmMain
 
         AddView("Map", viewMap)
         viewMap.myInit()
-        AddView("Form Designer", vFormDesigner)
+        AddView("Form Designer", viewForms)
+        AddView("Settings", viewSetting)
+        viewSetting.MyInit()
 
         ToolTips.AddToolTIps(sender)
 

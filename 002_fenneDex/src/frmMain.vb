@@ -6,6 +6,8 @@ Public Class frmMain
 
     Private _fTransition As New frmTransisition
 
+    Private WithEvents myReports As New viewReports
+
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If kmtUtils.ToInt(kmtUtils.GetConfigSetting("TandC")) < TERMSVERSION Then
@@ -17,6 +19,9 @@ Public Class frmMain
                 Exit Sub
             End If
         End If
+
+        AddView("Reports", myReports)
+        myReports.MyInit()
 
         ToolTips.AddToolTIps(sender)
 

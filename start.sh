@@ -6,7 +6,7 @@
 set -eu
 top=$(cd "$(dirname "$0")" && pwd)
 export MONO_IOMAP=all LANG=en_GB.UTF-8
-. "$top/.ci/services" || true
+. "$top/.ci/services"
 dotnet build "$top/002_fenneDex/src" 2>&1 | grep -E " error |Build succeeded" | sort -u
 app="$top/002_fenneDex/src/bin/Debug/net48"
 root="${DATAROOT:-$HOME/Daldarix}"

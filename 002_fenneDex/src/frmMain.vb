@@ -5,6 +5,7 @@ Public Class frmMain
     Private Const TERMSVERSION As Integer = 1
 
     Private _fTransition As New frmTransisition
+    Private WithEvents myDashboard As New DashboardView
     Friend WithEvents viewMap As New MapReview
 
     Private WithEvents myReports As New viewReports
@@ -21,6 +22,8 @@ Public Class frmMain
             End If
         End If
 
+        AddView("Dashboard", myDashboard)
+        myDashboard.myInit()
         AddView("Map", viewMap)
         viewMap.myInit()
         AddView("Reports", myReports)
@@ -32,9 +35,11 @@ Public Class frmMain
 
     Private Sub AddView(sTitle As String, cView As Control)
         Dim tp As New TabPage(sTitle)
+        ' The page is sized by the tabs before the view fills it, so anchored controls keep their
+        ' margins.
+        tabViews.TabPages.Add(tp)
         cView.Dock = DockStyle.Fill
         tp.Controls.Add(cView)
-        tabViews.TabPages.Add(tp)
     End Sub
 
     Private Sub viewMap_eSetOpenJobCaption(sCaption As String) Handles viewMap.eSetOpenJobCaption

@@ -7,6 +7,7 @@ Public Class frmMain
     Private _fTransition As New frmTransisition
     Private WithEvents myDashboard As New DashboardView
     Friend WithEvents viewMap As New MapReview
+    Friend WithEvents viewSetting As New viewSettings
 
     Private WithEvents myReports As New viewReports
 
@@ -28,6 +29,8 @@ Public Class frmMain
         viewMap.myInit()
         AddView("Reports", myReports)
         myReports.MyInit()
+        AddView("Settings", viewSetting)
+        viewSetting.MyInit()
 
         ToolTips.AddToolTIps(sender)
 

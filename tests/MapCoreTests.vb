@@ -25,6 +25,7 @@ Public Class MapCoreTests
     Private Function ShowMain() As frmMain
         Dim f As New frmMain
         f.Show()
+        f.tabViews.SelectedTab = CType(f.viewMap.Parent, TabPage)
         Application.DoEvents()
         Return f
     End Function

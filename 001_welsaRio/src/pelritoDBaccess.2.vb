@@ -1143,8 +1143,8 @@ Partial Public Class pelritoDBaccess
         If Connect() = False Then
             Return bResult
         End If
-        _pelritoCN.initReader(sSQL)
-        If _pelritoCN.HasRows Then
+        ' A DB without tblFeatures (a new, empty K-DB) gives no reader and no date.
+        If _pelritoCN.initReader(sSQL) AndAlso _pelritoCN.HasRows Then
             _pelritoCN.Read()
             dt = _pelritoCN.GetDate(0)
             If dt.Year > 2014 Then 'just test that this worked!

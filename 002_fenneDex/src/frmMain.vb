@@ -5,11 +5,11 @@ Public Class frmMain
     Private Const TERMSVERSION As Integer = 1
 
     Private _fTransition As New frmTransisition
-    Private WithEvents myDashboard As New DashboardView
+    Friend WithEvents viewDashboard As New DashboardView
     Friend WithEvents viewMap As New MapReview
+    Friend WithEvents viewReport As New viewReports
     Friend WithEvents viewSetting As New viewSettings
-
-    Private WithEvents myReports As New viewReports
+    Friend WithEvents viewForms As New viewFormDesigner
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -23,12 +23,13 @@ Public Class frmMain
             End If
         End If
 
-        AddView("Dashboard", myDashboard)
-        myDashboard.myInit()
+        AddView("Dashboard", viewDashboard)
+        viewDashboard.myInit()
         AddView("Map", viewMap)
         viewMap.myInit()
-        AddView("Reports", myReports)
-        myReports.MyInit()
+        AddView("Reports", viewReport)
+        viewReport.MyInit()
+        AddView("Form Designer", viewForms)
         AddView("Settings", viewSetting)
         viewSetting.MyInit()
 

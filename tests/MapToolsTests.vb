@@ -19,6 +19,7 @@ Public Class MapToolsTests
     Private Function ShowJob(sJFL As String) As MapReview
         Dim f As New frmMain
         f.Show()
+        f.tabViews.SelectedTab = CType(f.viewMap.Parent, TabPage)
         Application.DoEvents()
         f.viewMap.OpenJobFile(sJFL)
         Return f.viewMap

@@ -514,6 +514,15 @@ Partial Public Class pelritoDBaccess
         Return True
     End Function
 
+    Public Function DeleteInactiveUsers() As Integer
+        If Connect() = False Then
+            Return 0
+        End If
+        Dim iRows As Integer = _pelritoCN.ExecuteNonQuery("DELETE FROM tblUsers WHERE UserActive=@p0", 0)
+        _pelritoCN.Close()
+        Return iRows
+    End Function
+
     Public Function GetJobList(iFilter As Integer) As List(Of String)
         Dim lstResult As New List(Of String)
         Dim sSQL As String = "SELECT JobName,UserName,JobStatus FROM tbljobs"
@@ -1134,8 +1143,8 @@ Partial Public Class pelritoDBaccess
         If Connect() = False Then
             Return bResult
         End If
-        _pelritoCN.initReader(sSQL)
-        If _pelritoCN.HasRows Then
+        ' A DB without tblFeatures (a new, empty K-DB) gives no reader and no date.
+        If _pelritoCN.initReader(sSQL) AndAlso _pelritoCN.HasRows Then
             _pelritoCN.Read()
             dt = _pelritoCN.GetDate(0)
             If dt.Year > 2014 Then 'just test that this worked!

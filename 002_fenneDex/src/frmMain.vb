@@ -5,7 +5,11 @@ Public Class frmMain
     Private Const TERMSVERSION As Integer = 1
 
     Private _fTransition As New frmTransisition
+    Friend WithEvents viewDashboard As New DashboardView
     Friend WithEvents viewMap As New MapReview
+    Friend WithEvents viewReport As New viewReports
+    Friend WithEvents viewSetting As New viewSettings
+    Friend WithEvents viewForms As New viewFormDesigner
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -19,8 +23,15 @@ Public Class frmMain
             End If
         End If
 
+        AddView("Dashboard", viewDashboard)
+        viewDashboard.myInit()
         AddView("Map", viewMap)
         viewMap.myInit()
+        AddView("Reports", viewReport)
+        viewReport.MyInit()
+        AddView("Form Designer", viewForms)
+        AddView("Settings", viewSetting)
+        viewSetting.MyInit()
 
         ToolTips.AddToolTIps(sender)
 
@@ -28,9 +39,11 @@ Public Class frmMain
 
     Private Sub AddView(sTitle As String, cView As Control)
         Dim tp As New TabPage(sTitle)
+        ' The page is sized by the tabs before the view fills it, so anchored controls keep their
+        ' margins.
+        tabViews.TabPages.Add(tp)
         cView.Dock = DockStyle.Fill
         tp.Controls.Add(cView)
-        tabViews.TabPages.Add(tp)
     End Sub
 
     Private Sub viewMap_eSetOpenJobCaption(sCaption As String) Handles viewMap.eSetOpenJobCaption

@@ -294,6 +294,20 @@ Public Class MapToolsTests
     End Sub
 
     <Fact>
+    Public Sub M24_ALocationCopiedToTheClipboardCentresTheMap()
+        Dim view As MapReview = ShowJob(WriteJob(NewDataRoot(), "Job1", SIGN, KERB))
+        Clipboard.SetText(SIGN.Replace("300100.000 250100.000", "300500.000 250600.000"))
+        Dim dtEnd As Date = Date.Now.AddSeconds(5)
+        Do While view._myMap.ScreenToWorld(view.picMap.Width / 2, view.picMap.Height / 2).X < 300499 AndAlso Date.Now < dtEnd
+            pelritoUtils.pauseForMilliSecs(100)
+        Loop
+        Dim pt As pelritoMaths.dPT3d = view._myMap.ScreenToWorld(view.picMap.Width / 2, view.picMap.Height / 2)
+        Assert.Equal(300500, pt.X, 0)
+        Assert.Equal(250600, pt.Y, 0)
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub M24_HoleRotateTurnsTheJobsPhotosUprightByTheirExifOrientation()
         Dim sRoot As String = NewDataRoot()
         Dim sPhoto As String = pelritoUtils.GetMyDaldarixDesktopImageLibraryFolder().Replace("\", "/") & "/H1.JPG"

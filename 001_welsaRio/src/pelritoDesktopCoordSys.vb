@@ -1,5 +1,5 @@
-' WGS84 latitude/longitude to a national grid: a 7-parameter Helmert shift to the grid's datum,
-' then Transverse Mercator. fenneDex reaches this namespace as kmtDesktopCoordSys.
+' WGS84 latitude/longitude to a national grid (and back): a 7-parameter Helmert shift to the
+' grid's datum, then Transverse Mercator. fenneDex reaches this namespace as kmtDesktopCoordSys.
 Namespace Global.pelritoDesktopCoordSys
 
     Public Class DesktopCoordSysConverter
@@ -45,6 +45,24 @@ Namespace Global.pelritoDesktopCoordSys
             dZ = dAlt
             If _aHelmert IsNot Nothing Then HelmertShift(phi, lam, dZ)
             ToGrid(phi, lam, dE, dN)
+        End Sub
+
+        ' The inverse of LatLngAlttoENZ (grid to WGS84), by Newton's method from the grid's origin.
+        Public Sub ENZtoLatLngAlt(dE As Double, dN As Double, dZ As Double, ByRef dLat As Double, ByRef dLng As Double, ByRef dAlt As Double)
+            Const dStep As Double = 0.00001
+            dLat = _dLat0 * 180 / Math.PI : dLng = _dLng0 * 180 / Math.PI : dAlt = dZ
+            For i As Integer = 1 To 20
+                Dim e0, n0, e1, n1, e2, n2, z As Double
+                LatLngAlttoENZ(dLat, dLng, dZ, e0, n0, z)
+                If Math.Abs(dE - e0) + Math.Abs(dN - n0) < 0.0001 Then Exit For
+                LatLngAlttoENZ(dLat + dStep, dLng, dZ, e1, n1, z)
+                LatLngAlttoENZ(dLat, dLng + dStep, dZ, e2, n2, z)
+                Dim a As Double = (e1 - e0) / dStep, b As Double = (e2 - e0) / dStep
+                Dim c As Double = (n1 - n0) / dStep, d As Double = (n2 - n0) / dStep
+                Dim det As Double = a * d - b * c
+                dLat += (d * (dE - e0) - b * (dN - n0)) / det
+                dLng += (a * (dN - n0) - c * (dE - e0)) / det
+            Next
         End Sub
 
         ' WGS84 geodetic -> cartesian -> Helmert -> geodetic on the grid's ellipsoid.

@@ -2,9 +2,12 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports System.Xml.Linq
 Imports Ionic.Zip
+Imports DocumentFormat.OpenXml.Packaging
+Imports X = DocumentFormat.OpenXml.Spreadsheet
 
 ' Converts between JFL jobs and plain text formats (CSV, DXF, MapInfo MID/MIF, KML/KMZ, the MX7
 ' panorama CSV), and cuts JFL lines into segments. Geometry is written in the files' WKT dialect.
+' Jobs are also exported to Excel workbooks (DocumentFormat.OpenXml).
 Public Class JFLtoASCII
 
 #Region "Imports into JFL"
@@ -352,11 +355,230 @@ Public Class JFLtoASCII
 
 #End Region
 
+#Region "Exports out of JFL"
+
+    ''' <summary>
+    ''' One feature a row: Class, FOID, Edited, X and Y (the point, or the middle of a line or
+    ''' polygon), WKT, then the attributes, with photo values as the EXPORTPHOTO options give them.
+    ''' bTab writes tab-separated values, bOnlyEdited only the features with an _EDITTED date,
+    ''' bHeader a first row of column names. With SEPARATECSV "1" each class goes to a file of its
+    ''' own, "&lt;name&gt;-&lt;class&gt;" beside sOutFile. sAttachment gets the files written, joined by ";".
+    ''' </summary>
+    Public Function ConvertJFLtoCSV(sJFL As String, sOutFile As String, bTab As Boolean, bOnlyEdited As Boolean, bHeader As Boolean, ByRef sAttachment As String) As Boolean
+        Try
+            Dim sDelim As String = If(bTab, vbTab, ",")
+            Dim sFolder As String = FolderOf(sOutFile)
+            Dim bSeparate As Boolean = GetConfigSetting("SEPARATECSV") = "1"
+            Dim lstFiles As New List(Of String)
+            Dim lstFeatures As List(Of JFLFeature) = ReadFeatures(sJFL, PhotoOptions(sFolder))
+            For Each grp In lstFeatures.Where(Function(f) f.sEdited <> "" OrElse Not bOnlyEdited).GroupBy(Function(f) If(bSeparate, f.sClass, ""))
+                Dim sFile As String = sOutFile
+                If bSeparate Then sFile = Path.Combine(sFolder, FileTitle(sOutFile) & "-" & grp.Key & Path.GetExtension(sOutFile))
+                Dim lstRows As List(Of String()) = TableRows(grp.ToList, True)
+                If Not bHeader Then lstRows.RemoveAt(0)
+                File.WriteAllLines(sFile, lstRows.Select(Function(a) String.Join(sDelim, a.Select(Function(s) If(s.Contains(sDelim), """" & s & """", s)))))
+                lstFiles.Add(sFile)
+            Next
+            sAttachment = String.Join(";", lstFiles)
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertJFLtoCSV " & sJFL & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A MapInfo MID/MIF pair a class in sOutFolder, named after the class (a free name, so that
+    ''' earlier exports stay): points, lines (Pline) and polygons (Region), with a MID row of Class,
+    ''' FOID, Edited and the attributes. The MIF header takes the header lines of the MIF that
+    ''' GPSMAPINFOPROJECTION names in Resources (its CoordSys), then the MIDMIFHEADER text.
+    ''' </summary>
+    Public Function ConvertJFLtoMIDMIF(sJFL As String, sOutFolder As String) As Boolean
+        Try
+            Dim lstHeader As New List(Of String) From {"Version 300", "Charset ""WindowsLatin1""", "Delimiter "","""}
+            For Each sLine As String In ReadAllLines(GetMyDaldarixFolder() & "\Resources\" & GetConfigSetting("GPSMAPINFOPROJECTION") & ".mif")
+                Dim sKey As String = getCSVField(0, sLine.Trim, " ").ToUpper
+                If sKey = "COLUMNS" OrElse sKey = "DATA" Then Exit For
+                If Not {"", "VERSION", "CHARSET", "DELIMITER"}.Contains(sKey) Then lstHeader.Add(sLine)
+            Next
+            Dim sExtra As String = GetConfigSetting("MIDMIFHEADER").Replace("''", """")
+            If sExtra <> "" Then lstHeader.Add(sExtra)
+            For Each grp In ReadFeatures(sJFL, PhotoOptions(sOutFolder)).GroupBy(Function(f) f.sClass)
+                Dim lstRows As List(Of String()) = TableRows(grp.ToList, False)
+                Dim lstMIF As New List(Of String)(lstHeader)
+                lstMIF.Add("Columns " & lstRows(0).Length)
+                lstMIF.AddRange(lstRows(0).Select(Function(s) "  " & s & " Char(254)"))
+                lstMIF.Add("Data")
+                For Each f As JFLFeature In grp
+                    Dim aXY() As String = f.lstNodes.Select(Function(p) p.asXY()).ToArray
+                    Select Case If(aXY.Length = 0, "", f.GeomType)
+                        Case "POINT"
+                            lstMIF.Add("Point " & aXY(0))
+                        Case "LINESTRING"
+                            lstMIF.Add("Pline " & aXY.Length)
+                            lstMIF.AddRange(aXY)
+                        Case "POLYGON"
+                            lstMIF.Add("Region 1")
+                            lstMIF.Add("  " & aXY.Length)
+                            lstMIF.AddRange(aXY)
+                        Case Else
+                            lstMIF.Add("None")
+                    End Select
+                Next
+                Dim sMIF As String = MkUnique(sOutFolder & "\" & grp.Key & ".MIF")
+                File.WriteAllLines(sMIF, lstMIF)
+                File.WriteAllLines(Path.ChangeExtension(sMIF, ".MID"), lstRows.Skip(1).Select(Function(a) String.Join(",", a.Select(Function(s) """" & s & """"))))
+            Next
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertJFLtoMIDMIF " & sJFL & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A KML of the features: a Folder a class, a Placemark a feature (its id and name the FOID,
+    ''' its attributes as ExtendedData and as a description table that shows the photos from the
+    ''' "images" folder beside the KML, where SetKMLJPGOptions copies them). The grid coordinates
+    ''' are converted to WGS84 with the GPSCOORDSYS converter.
+    ''' </summary>
+    Public Function ConvertJFLtoKML(sJFL As String, sKML As String) As Boolean
+        Try
+            Dim oPhotos As New ExportHelper
+            oPhotos.SetKMLJPGOptions(FolderOf(sKML))
+            Dim ns As XNamespace = "http://www.opengis.net/kml/2.2"
+            Dim xDoc As New XElement(ns + "Document", New XElement(ns + "name", FileTitle(sKML)))
+            For Each grp In ReadFeatures(sJFL, oPhotos).GroupBy(Function(f) f.sClass)
+                Dim xFolder As New XElement(ns + "Folder", New XElement(ns + "name", grp.Key))
+                For Each f As JFLFeature In grp.Where(Function(x) x.lstNodes.Count > 0)
+                    Dim lstNodes As List(Of dPT3d) = f.lstNodes
+                    If f.GeomType = "POLYGON" Then lstNodes = lstNodes.Concat({lstNodes(0)}).ToList
+                    Dim xCoords As New XElement(ns + "coordinates", String.Join(" ", lstNodes.Select(Function(p) LngLat(p))))
+                    Dim xGeom As XElement
+                    Select Case f.GeomType
+                        Case "POINT"
+                            xGeom = New XElement(ns + "Point", xCoords)
+                        Case "POLYGON"
+                            xGeom = New XElement(ns + "Polygon", New XElement(ns + "outerBoundaryIs", New XElement(ns + "LinearRing", xCoords)))
+                        Case Else
+                            xGeom = New XElement(ns + "LineString", xCoords)
+                    End Select
+                    Dim sRows As String = String.Join("", f.lstAttribs.Select(Function(kv) "<tr><td>" & kv.Key & "</td><td>" &
+                        If(kv.Value.ToUpper.EndsWith(".JPG"), "<img src=""images/" & kv.Value & """ width=""300""/>", kv.Value) & "</td></tr>"))
+                    xFolder.Add(New XElement(ns + "Placemark", New XAttribute("id", f.sFOID), New XElement(ns + "name", f.sFOID),
+                        New XElement(ns + "description", New XCData("<table>" & sRows & "</table>")),
+                        New XElement(ns + "ExtendedData", f.lstAttribs.Select(Function(kv) New XElement(ns + "Data", New XAttribute("name", kv.Key), New XElement(ns + "value", kv.Value)))),
+                        xGeom))
+                Next
+                xDoc.Add(xFolder)
+            Next
+            Call New XDocument(New XElement(ns + "kml", xDoc)).Save(sKML)
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertJFLtoKML " & sJFL & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' An Excel workbook of the features: a sheet a class, named after it, with the columns of the
+    ''' CSV export and a row a feature; photo values as the EXPORTPHOTO options give them.
+    ''' </summary>
+    Public Function ConvertJFLtoXLSX(sJFL As String, sXLSX As String) As Boolean
+        Try
+            Using doc As SpreadsheetDocument = SpreadsheetDocument.Create(sXLSX, DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook)
+                Dim wbPart As WorkbookPart = doc.AddWorkbookPart()
+                wbPart.Workbook = New X.Workbook(New X.Sheets())
+                For Each grp In ReadFeatures(sJFL, PhotoOptions(FolderOf(sXLSX))).GroupBy(Function(f) f.sClass)
+                    Dim data As New X.SheetData
+                    For Each aRow As String() In TableRows(grp.ToList, True)
+                        data.AppendChild(New X.Row(aRow.Select(Function(s) New X.Cell With {.DataType = X.CellValues.InlineString, .InlineString = New X.InlineString(New X.Text(s))})))
+                    Next
+                    Dim wsPart As WorksheetPart = wbPart.AddNewPart(Of WorksheetPart)()
+                    wsPart.Worksheet = New X.Worksheet(data)
+                    Dim iSheet As Integer = wbPart.Workbook.Sheets.Count + 1
+                    wbPart.Workbook.Sheets.AppendChild(New X.Sheet With {.Id = wbPart.GetIdOfPart(wsPart), .SheetId = CUInt(iSheet), .Name = Left(grp.Key, 31)})
+                Next
+            End Using
+            Return True
+        Catch ex As Exception
+            logtofile("ConvertJFLtoXLSX " & sJFL & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
+
+#End Region
+
 #Region "Records, columns and coordinates"
+
+    ' A feature of a JFL: its class, FOID, geometry (and nodes), _EDITTED date and its other
+    ' pairs in their order.
+    Friend Class JFLFeature
+        Public sClass, sFOID, sGeom, sEdited As String
+        Public lstNodes As New List(Of dPT3d)
+        Public lstAttribs As New List(Of KeyValuePair(Of String, String))
+
+        Public Function Attrib(sName As String) As String
+            Return If(lstAttribs.FirstOrDefault(Function(kv) kv.Key = sName).Value, "")
+        End Function
+
+        ' POINT, LINESTRING or POLYGON.
+        Public Function GeomType() As String
+            Return getCSVField(0, sGeom, "(").Trim.ToUpper
+        End Function
+
+        ' The point, the middle of a line or the centre of a polygon; Nothing without a geometry.
+        Public Function Centre() As dPT3d
+            If lstNodes.Count = 0 Then Return Nothing
+            If GeomType() = "LINESTRING" Then Return PolyLineMidPoint(lstNodes)
+            If GeomType() = "POLYGON" Then Return PolyCentre(lstNodes)
+            Return lstNodes(0)
+        End Function
+    End Class
+
+    ' The features of the JFL; photo values go through oPhotos' options when it is given.
+    Friend Shared Function ReadFeatures(sJFL As String, Optional oPhotos As ExportHelper = Nothing) As List(Of JFLFeature)
+        Dim lst As New List(Of JFLFeature)
+        For Each sLine As String In ReadAllLines(sJFL)
+            Dim f As New JFLFeature With {.sClass = ExtractJSONfield("_CLASS", sLine), .sFOID = ExtractJSONfield("_FOID", sLine),
+                                          .sGeom = ExtractJSONfield("_GEOM", sLine), .sEdited = ExtractJSONfield("_EDITTED", sLine)}
+            If f.sClass = "" Then Continue For
+            WKTtoPTS(f.sGeom, f.lstNodes)
+            For Each sName As String In ExtractJSONFieldNames(sLine).Where(Function(s) Not s.StartsWith("_")).Distinct
+                Dim sValue As String = ExtractJSONfield(sName, sLine)
+                If oPhotos IsNot Nothing AndAlso sValue.ToUpper.EndsWith(".JPG") Then sValue = oPhotos.ExpandPathToJPG(sValue)
+                f.lstAttribs.Add(New KeyValuePair(Of String, String)(sName, sValue))
+            Next
+            lst.Add(f)
+        Next
+        Return lst
+    End Function
+
+    ' The photo options of an export to sFolder: EXPORTPHOTO, then PHOTOONLINEURL.
+    Friend Shared Function PhotoOptions(sFolder As String) As ExportHelper
+        Dim oHelper As New ExportHelper
+        oHelper.ReadJPGOptions(sFolder)
+        oHelper.ForceHyperLinkExport()
+        Return oHelper
+    End Function
+
+    ' The column names (Class, FOID, Edited, with bGeometry X, Y and WKT, then the attributes)
+    ' and a row a feature.
+    Private Function TableRows(lstFeatures As List(Of JFLFeature), bGeometry As Boolean) As List(Of String())
+        Dim lstNames As List(Of String) = lstFeatures.SelectMany(Function(f) f.lstAttribs.Select(Function(kv) kv.Key)).Distinct.ToList
+        Dim aGeomNames() As String = If(bGeometry, {"X", "Y", "WKT"}, {})
+        Dim lstRows As New List(Of String()) From {{"Class", "FOID", "Edited"}.Concat(aGeomNames).Concat(lstNames).ToArray}
+        For Each f As JFLFeature In lstFeatures
+            Dim pt As dPT3d = f.Centre()
+            Dim aGeom() As String = If(pt Is Nothing, {"", "", ""}, {getCSVField(0, pt.asXY, " "), getCSVField(1, pt.asXY, " "), f.sGeom})
+            lstRows.Add({f.sClass, f.sFOID, f.sEdited}.Concat(If(bGeometry, aGeom, {})).Concat(lstNames.Select(Function(s) f.Attrib(s))).ToArray)
+        Next
+        Return lstRows
+    End Function
 
     ' A new JFL with its job header (the job is the file's name); its folder is made when missing.
     Friend Shared Function OpenJFL(sJFL As String, sUser As String) As StreamWriter
-        Dim sFolder As String = Path.GetDirectoryName(sJFL.Replace("\"c, Path.DirectorySeparatorChar))
+        Dim sFolder As String = FolderOf(sJFL)
         If sFolder <> "" Then Directory.CreateDirectory(sFolder)
         Dim sw As New StreamWriter(sJFL)
         sw.WriteLine(ExportHelper.mkJobHeader(FileTitle(sJFL), sUser))
@@ -391,6 +613,11 @@ Public Class JFLtoASCII
 
     Private Shared Function FileTitle(sFile As String) As String
         Return Path.GetFileNameWithoutExtension(sFile.Replace("\"c, "/"c))
+    End Function
+
+    ' The folder of a path whose separators may be "\".
+    Friend Shared Function FolderOf(sFile As String) As String
+        Return Path.GetDirectoryName(sFile.Replace("\"c, Path.DirectorySeparatorChar))
     End Function
 
     ' Every row of a delimited file, quoted fields allowed.
@@ -445,16 +672,27 @@ Public Class JFLtoASCII
     ' The converter is built once, from GPSCOORDSYS, as the rest of the program builds it.
     Private _coordConv As DesktopCoordSysConverter
 
+    Private Function CoordConv() As DesktopCoordSysConverter
+        If _coordConv Is Nothing Then
+            _coordConv = New DesktopCoordSysConverter(GetMyDaldarixFolder() & "\Resources\" & GetConfigSetting("GPSCOORDSYS") & ".DAT")
+        End If
+        Return _coordConv
+    End Function
+
     ' A grid point; bLatLng: dX and dY are WGS84 longitude and latitude, converted to the
     ' GPSCOORDSYS grid.
     Private Function ToPoint(dX As Double, dY As Double, bLatLng As Boolean) As dPT3d
         If Not bLatLng Then Return New dPT3d(dX, dY, 0)
-        If _coordConv Is Nothing Then
-            _coordConv = New DesktopCoordSysConverter(GetMyDaldarixFolder() & "\Resources\" & GetConfigSetting("GPSCOORDSYS") & ".DAT")
-        End If
         Dim dE, dN, dZ As Double
-        _coordConv.LatLngAlttoENZ(dY, dX, 100, dE, dN, dZ)
+        CoordConv().LatLngAlttoENZ(dY, dX, 100, dE, dN, dZ)
         Return New dPT3d(dE, dN, 0)
+    End Function
+
+    ' "longitude,latitude" (WGS84) of a grid point.
+    Private Function LngLat(pt As dPT3d) As String
+        Dim dLat, dLng, dAlt As Double
+        CoordConv().ENZtoLatLngAlt(pt.X, pt.Y, 0, dLat, dLng, dAlt)
+        Return dLng.ToString("0.000000000", Globalization.CultureInfo.InvariantCulture) & "," & dLat.ToString("0.000000000", Globalization.CultureInfo.InvariantCulture)
     End Function
 
 #End Region

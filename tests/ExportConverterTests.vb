@@ -185,4 +185,29 @@ Public Class ExportConverterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub M7_ExportWritesTheOpenJobInTheFormatAUTOEXPORTPicksOrInAll()
+        Dim sJFL As String = NewJob()
+        Dim f As New frmMain
+        f.Show()
+        Application.DoEvents()
+        Dim view As MapReview = f.viewMap
+        view.OpenJobFile(sJFL)
+        Dim sExports As String = pelritoUtils.GetMyDaldarixDesktopDataFolder() & "/Exports"
+        pelritoUtils.SetConfigSetting("AUTOEXPORT", "3")
+        view.btnExport.PerformClick()
+        Assert.Equal({"Kerb.shp", "Pole.shp"}, Directory.GetFiles(sExports, "*.shp").Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
+        Assert.False(File.Exists(sExports & "/Job1.CSV"))
+
+        ' None set: every format. The DOCX page has the photo and the map that the view draws.
+        pelritoUtils.SetConfigSetting("AUTOEXPORT", "0")
+        view.btnExport.PerformClick()
+        Assert.All({"Job1.CSV", "Job1.TAB", "Pole(2).shp", "Pole.MIF", "Pole.MID", "P1.docx", "Job1.XLSX"}, Sub(s) Assert.True(File.Exists(sExports & "/" & s), s))
+        Using doc As WordprocessingDocument = WordprocessingDocument.Open(sExports & "/P1.docx", False)
+            Assert.Equal(2, doc.MainDocumentPart.ImageParts.Count)
+        End Using
+        Assert.Equal("Exported to " & pelritoUtils.GetMyDaldarixDesktopDataFolder() & "\Exports", view.lblMapStatusPrompt.Text)
+        CloseAllForms()
+    End Sub
+
 End Class

@@ -148,6 +148,66 @@ Public Class MapReview
 
 #End Region
 
+#Region "Export"
+
+    ' M7: exports the open job to the export folder in the format AUTOEXPORT picks (1 CSV, 2 TAB,
+    ' 3 SHP, 4 MID/MIF, 5 DOCX, 6 XLSX, as the sync view's conversion does), or in all of them
+    ' when none is set.
+    Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
+        Dim sJFL As String = kmtDataEngine.GetCurrentJob()
+        If Not File.Exists(sJFL) Then Exit Sub
+        Dim bDone As Boolean = ExportJob(sJFL, kmtUtils.ToInt(kmtUtils.GetConfigSetting("AUTOEXPORT")))
+        lblMapStatusPrompt.Text = If(bDone, "Exported to " & ExportHelper.GetExportFolder(), "Export failed")
+        lblMapStatusPrompt.Visible = True
+        lblMapStatusPrompt.BringToFront()
+    End Sub
+
+    ' The DOCX pages take their maps from this view. Class-named sets (SHP, MID/MIF) take free
+    ' names, so that other jobs' exports stay.
+    Friend Function ExportJob(sJFL As String, iFormat As Integer) As Boolean
+        Dim sFolder As String = ExportHelper.GetExportFolder()
+        Dim sName As String = sFolder & "\" & Path.GetFileNameWithoutExtension(sJFL)
+        Dim oASCII As New JFLtoASCII
+        Dim bDone As Boolean = True
+        AddHandler kmtJFLtoIceDOCX.ICEDOCX.eRequestMap, AddressOf DrawFeatureMap
+        Try
+            For i As Integer = 1 To 6
+                If iFormat <> 0 AndAlso iFormat <> i Then Continue For
+                Select Case i
+                    Case 1, 2
+                        bDone = oASCII.ConvertJFLtoCSV(sJFL, sName & If(i = 2, ".TAB", ".CSV"), i = 2, False, True, "") And bDone
+                    Case 3
+                        bDone = New JFLtoSHP().ConvertJFLtoSHP(sJFL, sFolder, False) > 0 And bDone
+                    Case 4
+                        bDone = oASCII.ConvertJFLtoMIDMIF(sJFL, sFolder) And bDone
+                    Case 5
+                        bDone = kmtJFLtoIceDOCX.ICEDOCX.ConvertJFLtoDOCX(sJFL, sFolder) And bDone
+                    Case 6
+                        bDone = oASCII.ConvertJFLtoXLSX(sJFL, sName & ".XLSX") And bDone
+                End Select
+            Next
+        Finally
+            RemoveHandler kmtJFLtoIceDOCX.ICEDOCX.eRequestMap, AddressOf DrawFeatureMap
+        End Try
+        Return bDone
+    End Function
+
+    ' Draws the open job around the feature, highlighted, into the image file: twice the feature's
+    ' extent, or 80 units across a point.
+    Private Sub DrawFeatureMap(sJFL As String, sFOID As String, sImageFile As String)
+        Dim oMap As New kmtMapEngine With {.lstFeatures = _myMap.lstFeatures.Where(Function(f) f.sFOID = sFOID).ToList}
+        If oMap.lstFeatures.Count = 0 Then Exit Sub
+        oMap.SetViewSize(640, 480)
+        oMap.ZoomToExtents()
+        oMap.PanAndZoom(320, 240, If(oMap.lstFeatures(0).iFeaturetype = 1, 8, 0.5))
+        oMap.lstHighlights.AddRange(oMap.lstFeatures)
+        oMap.lstFeatures = _myMap.lstFeatures
+        oMap.sSuppressedClasses = _myMap.sSuppressedClasses
+        oMap.RenderToFile(sImageFile)
+    End Sub
+
+#End Region
+
 #Region "Map"
 
     Friend Sub Redraw()

@@ -264,6 +264,24 @@ Public Class MapToolsTests
     End Sub
 
     <Fact>
+    Public Sub M22_PublishSendsTheTickedClassesAsZippedShapefilesToTheCloud()
+        Dim sRoot As String = NewDataRoot()
+        Dim sCloud As String = UseTestServers() & "/Cloud/public"
+        pelritoUtils.SetConfigSetting("COMPANY", "acme")
+        Dim view As MapReview = ShowJob(WriteJob(sRoot, "Pub" & Guid.NewGuid.ToString("N"), SIGN.Replace("Sign", "PubSign"), KERB.Replace("Kerb", "PubKerb")))
+        ClickOn(view.lnkPublish)
+        Dim f As frmPublish2 = OpenForm(Of frmPublish2)()
+        f.chkedFeatures.SetItemChecked(f.chkedFeatures.Items.IndexOf("PubSign"), True)
+        f.btnProcess.PerformClick()
+        Assert.Equal("Publishing Complete", f.lstProgress.Items(f.lstProgress.Items.Count - 1))
+        Using z As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(sCloud & "/PubSign-Package.ZIP")
+            Assert.Contains("ACME-PubSign.shp", z.EntryFileNames.Select(Function(s) Path.GetFileName(s)))
+        End Using
+        Assert.False(File.Exists(sCloud & "/PubKerb-Package.ZIP"))
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub M23_MXProcessingLoadsTheProcessedProjectsAsAJob()
         Dim sRoot As String = NewDataRoot()
         pelritoUtils.SetConfigSetting("KELLYROOTPROCESSED", sRoot & "/processed")

@@ -382,6 +382,10 @@ Partial Class MapReview
         picMap.Invalidate()
     End Sub
 
+    Private Sub lnkPublish_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkPublish.LinkClicked
+        ShowTool(Of frmPublish2)(Nothing)
+    End Sub
+
     ' myInit lists the projects of the folder that the form's Load reads, so it follows Show.
     Private Sub lnkMXProcess_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkMXProcess.LinkClicked
         Dim bNew As Boolean = _fMX Is Nothing OrElse _fMX.IsDisposed

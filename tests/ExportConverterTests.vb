@@ -188,10 +188,7 @@ Public Class ExportConverterTests
     <Fact>
     Public Sub M7_ExportWritesTheOpenJobInTheFormatAUTOEXPORTPicksOrInAll()
         Dim sJFL As String = NewJob()
-        Dim f As New frmMain
-        f.Show()
-        Application.DoEvents()
-        Dim view As MapReview = f.viewMap
+        Dim view As MapReview = ShowMain().viewMap
         view.OpenJobFile(sJFL)
         Dim sExports As String = pelritoUtils.GetMyDaldarixDesktopDataFolder() & "/Exports"
         pelritoUtils.SetConfigSetting("AUTOEXPORT", "3")

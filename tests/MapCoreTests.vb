@@ -22,14 +22,6 @@ Public Class MapCoreTests
         oDB.UpdateJobStatus(sJFL, sUser, "Received")
     End Sub
 
-    Private Function ShowMain() As frmMain
-        Dim f As New frmMain
-        f.Show()
-        f.tabViews.SelectedTab = CType(f.viewMap.Parent, TabPage)
-        Application.DoEvents()
-        Return f
-    End Function
-
     Private Function FOIDs(view As MapReview) As String
         Return String.Join(",", view._myMap.lstFeatures.Select(Function(x) x.sFOID).OrderBy(Function(s) s))
     End Function

@@ -43,6 +43,15 @@ Public Module TestData
         Return If(String.IsNullOrEmpty(s), sDefault, s)
     End Function
 
+    ' The main window with the map's page showing, so that its buttons can be pressed.
+    Public Function ShowMain() As frmMain
+        Dim f As New frmMain
+        f.Show()
+        f.tabViews.SelectedTab = CType(f.viewMap.Parent, TabPage)
+        Application.DoEvents()
+        Return f
+    End Function
+
     Public Sub CloseAllForms()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()

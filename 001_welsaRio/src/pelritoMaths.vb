@@ -170,8 +170,11 @@ Public Module pelritoMaths
                            New dPT3d(lst.Max(Function(p) p.X), lst.Max(Function(p) p.Y), lst.Max(Function(p) p.Z)))
     End Function
 
+    ' The lower of the lower-left corners and the upper of the upper-right ones, so a rectangle
+    ' whose corners are inverted (as a start value) adds nothing.
     Public Function GetRectUnion(r1 As dRECT3d, r2 As dRECT3d) As dRECT3d
-        Return GetNodeListRectangle(New List(Of dPT3d) From {r1.pLL, r1.pUR, r2.pLL, r2.pUR})
+        Return New dRECT3d(New dPT3d(Math.Min(r1.pLL.X, r2.pLL.X), Math.Min(r1.pLL.Y, r2.pLL.Y), Math.Min(r1.pLL.Z, r2.pLL.Z)),
+                           New dPT3d(Math.Max(r1.pUR.X, r2.pUR.X), Math.Max(r1.pUR.Y, r2.pUR.Y), Math.Max(r1.pUR.Z, r2.pUR.Z)))
     End Function
 
     Public Function is_between(pt As dPT3d, pLL As dPT3d, pUR As dPT3d) As Boolean

@@ -20,7 +20,7 @@ Partial Public Class frmUtils
 #Region "Local"
 
     Private _frmTransfer As frmTransfer
-    Private Sub LinkLabel6_LinkClicked_1(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel6_LinkClicked_1(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel6.LinkClicked
 
         Dim sIn As String = InputBox("JFL Containing ALL Current Data", "K-Util", kmtUtils.GetTempFolder() & "\ExternalQuery.JFL")
         Dim sProperty As String = InputBox("Property JFL", "K-Util", kmtUtils.GetMyDaldarixFolder() & "\Source\PropertyGaz.JFL")
@@ -79,14 +79,14 @@ Partial Public Class frmUtils
 
 #End Region
 
-    Private Sub lnkTransfer_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lnkTransfer_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkTransfer.LinkClicked
         If _frmTransfer Is Nothing Then
             _frmTransfer = New frmTransfer
             _frmTransfer.Show()
         End If
     End Sub
 
-    Private Sub lnkSegmentate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lnkSegmentate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkSegmentate.LinkClicked
         Dim sIn As String = InputBox("JFL Containing Current Data", "K-Util", kmtUtils.GetTempFolder() & "\drag.JFL")
         If sIn = "" Then Exit Sub
 
@@ -274,7 +274,7 @@ Partial Public Class frmUtils
     End Sub
 
 
-    Private Sub lnkFindCoveringPolygon_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lnkFindCoveringPolygon_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkFindCoveringPolygon.LinkClicked
 
         Dim sFile As String = InputBox("JFL Containing Current Data", "K-Util", kmtUtils.GetTempFolder() & "\drag.JFL")
         If sFile = "" Then Exit Sub
@@ -428,7 +428,7 @@ Partial Public Class frmUtils
         End If
     End Sub
 
-    Private Sub lnkBatchUpdate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lnkBatchUpdate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkBatchUpdate.LinkClicked
         Dim sBat As String = InputBox("Batch update file", "K-Util", kmtUtils.GetMyDaldarixFolder() & "\DesktopData\Inbox\Stilltodo\FixCrossRefs.txt")
         If sBat = "" Then Exit Sub
 
@@ -470,7 +470,7 @@ Partial Public Class frmUtils
     End Sub
 
 
-    Private Sub LinkLabel7_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel7_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel7.LinkClicked
         SampleHTTPpost()
     End Sub
 

@@ -21,7 +21,7 @@ Partial Public Class frmUtils
         Dim bLeading, bActive, bWriteLog As Boolean
         Dim iMatches As Integer = 0
         If dsData.GetIndividualSourceDetails(sSource, sSourceName, sTable, sKey, sEast, sNorth, bLeading, bActive, bWriteLog) Then
-            Dim sSQL As String = "SELECT " & sEast & "," & sNorth & ",* FROM " & sTable
+            Dim sSQL As String = "SELECT " & sEast & "," & sNorth & ",* FROM " & sKey
             ' A comma-separated subtype list becomes an IN list, e.g. "A,B" gives in ('A','B').
             ' Quotes are doubled first so that a subtype containing an apostrophe stays inside its
             ' literal.
@@ -110,7 +110,7 @@ Partial Public Class frmUtils
     ''' with fewer than three fields, or an empty source, are skipped. The "*" line marks the start
     ''' of this run in the report.
     ''' </summary>
-    Private Sub LinkLabel8_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel8_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel8.LinkClicked
         Dim sConfirmAssetBase As String = "C:\Users\jdoe\Documents\K-matic\CUSTOMERSETUPS\SAMPLECC K-matic\Dec2016fixes\ConfirmAssets"
         Dim sReport As String = GetTempFolder() & "\AssetMatchChangeCmds.txt"
         Dim sAssetMatchControl As String = GetTempFolder() & "\AssetMatchControl.txt"
@@ -134,7 +134,7 @@ Partial Public Class frmUtils
         MsgBox("done")
     End Sub
 
-    Private Sub LinkLabel9_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel9_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel9.LinkClicked
         Dim dsData As New DesktopExternalDataSource
         Dim sSQL As String
         sSQL = InputBox("Enter Initial Search SQL statement", "K-Util", "SELECT DISTINCT(<SUBTYPE>) FROM <TABLE>")
@@ -143,7 +143,7 @@ Partial Public Class frmUtils
         MessageBox.Show(dsData.MultiSourceSelect(sSQL, sCmdSQL).ToString & " Rows Affected")
     End Sub
 
-    Private Sub LinkLabel11_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel11_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel11.LinkClicked
         Dim dsData As New DesktopExternalDataSource
         Dim sSQL As String = txtReportSQL.Text
         If sSQL = "" Then Exit Sub
@@ -179,17 +179,28 @@ Partial Public Class frmUtils
         Next
     End Sub
 
-    Private Sub LinkLabel10_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    ''' <summary>
+    ''' "ShowReports" brings up the Support Reports panel, its list loaded from K-Reports.TXT.
+    ''' </summary>
+    Private Sub ShowPanel(ByVal sPanel As String)
+        If sPanel = "ShowReports" Then
+            Panel3.Visible = True
+            Panel3.BringToFront()
+            LoadSupportReports(GetMyDaldarixFolder() & "\K-Reports.TXT")
+        End If
+    End Sub
+
+    Private Sub LinkLabel10_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel10.LinkClicked
         ShowPanel("ShowReports")
     End Sub
 
-    Private Sub cboReports_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cboReports_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboReports.SelectedIndexChanged
         ' Field 1 after ":" is the SQL half of the combined title and SQL entry.
         Dim sSQL As String = getCSVField(1, cboReports.Text, ":")
         txtReportSQL.Text = sSQL
     End Sub
 
-    Private Sub LinkLabel12_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel12_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel12.LinkClicked
         kmtUtils.StartNewApp(GetMyDaldarixFolder() & "\K-Reports.TXT", "", False, False, False)
     End Sub
 
@@ -197,7 +208,7 @@ Partial Public Class frmUtils
     ''' Copies to MissingPhotoJob.JFL each feature whose Photo value equals a whole line of the
     ''' second file.
     ''' </summary>
-    Private Sub LinkLabel13_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel13_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel13.LinkClicked
         Dim sConfirmedJFL As String = InputBox("JFL Containing ALL Current Data", "K-Util", GetTempFolder() & "\ExternalQuery.JFL")
         Dim sAllPointsJFL As String = InputBox("Property JFL", "K-Util", GetMyDocsFolder() & "\Missing Photo Report GEO.TXT")
         If sConfirmedJFL = "" Then Exit Sub
@@ -371,7 +382,7 @@ Partial Public Class frmUtils
         Return iDupPairs
     End Function
 
-    Private Sub lnkDups_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkDups_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDups.LinkClicked
         Dim sjFL As String = InputBox("Enter JFL Path", "JFL To Check ", GetTempFolder() & "\ExternalQuery.JFL")
         If sjFL = "" Then Exit Sub
         Dim iFeatures As Integer = CheckForDuplicates(sjFL)
@@ -414,7 +425,7 @@ Partial Public Class frmUtils
         Return iCount
     End Function
 
-    Private Sub lnkFindContaining_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkFindContaining_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkFindContaining.LinkClicked
         Dim sjFL As String = InputBox("Enter JFL Path", "JFL To Check ", GetTempFolder() & "\ExternalQuery.JFL")
         If sjFL = "" Then Exit Sub
         Dim sFieldToCheck As String = InputBox("Enter Field To Check", "JFL To Check ", "LocationDesc")
@@ -469,6 +480,98 @@ Partial Public Class frmUtils
     End Sub
 
     ''' <summary>
+    ''' Rates the features of a route from the reference features that hold a Rating (points, or
+    ''' the middle of lines): a feature takes the Rating of the reference nearest to its middle,
+    ''' strictly within 50. One with no reference in range gets sNoMatchRating, or keeps its own
+    ''' Rating when that is "". The route is read whole first, so sNewJFL may be the route itself.
+    ''' Returns the number of features rated from a reference.
+    ''' </summary>
+    Public Function ApplyRatingFromReferencePointJFL(ByVal sRouteJFL As String, ByVal sRefPointJFL As String, ByVal sNoMatchRating As String, ByVal sNewJFL As String) As Integer
+        Dim sRouteLines() As String = File.ReadAllLines(sRouteJFL)
+        Dim lRefPTs As New List(Of dPT3d)
+        Dim lRefRatings As New List(Of String)
+        For Each sRefLine As String In File.ReadAllLines(sRefPointJFL)
+            Dim sRefGEOM As String = ExtractJSONfield("_GEOM", sRefLine)
+            Dim sRefRating As String = ExtractJSONfield("Rating", sRefLine)
+            If sRefGEOM <> "" And sRefRating <> "" Then
+                lRefPTs.Add(BestAssetLocation(sRefGEOM))
+                lRefRatings.Add(sRefRating)
+            End If
+        Next
+        Dim iRated As Integer = 0
+        Dim swNewJFL As New StreamWriter(sNewJFL)
+        For Each sLine As String In sRouteLines
+            Dim sGEOM As String = ExtractJSONfield("_GEOM", sLine)
+            If sGEOM <> "" Then
+                Dim dPT As dPT3d = BestAssetLocation(sGEOM)
+                Dim sRating As String = sNoMatchRating
+                Dim dTol As Double = 50
+                For i As Integer = 0 To lRefPTs.Count - 1
+                    Dim dDist As Double = GetDist(dPT.X, dPT.Y, lRefPTs(i).X, lRefPTs(i).Y)
+                    If dDist < dTol Then
+                        sRating = lRefRatings(i)
+                        dTol = dDist
+                    End If
+                Next
+                If dTol < 50 Then iRated += 1
+                If sRating <> "" Then sLine = ReplaceJSONfield("Rating", sRating, sLine)
+            End If
+            swNewJFL.WriteLine(sLine)
+        Next
+        swNewJFL.Close()
+        Return iRated
+    End Function
+
+    ''' <summary>
+    ''' Joins the consecutive lines of a JFL that share the value of sGroupField into pieces of
+    ''' dLength or more (a group's last piece takes what is left), e.g. 10 m survey segments of a
+    ''' Road into 100 m pieces. A piece keeps its first line's record with the joined _GEOM and
+    ''' the Rating that covers most of its length. Other records are copied as they are. The
+    ''' output folder is made when missing. Returns the number of pieces.
+    ''' </summary>
+    Public Function DissolveJFL(ByVal sJFL As String, ByVal sNewJFL As String, ByVal dLength As Double, ByVal sGroupField As String) As Integer
+        Directory.CreateDirectory(Path.GetDirectoryName(sNewJFL))
+        Dim swNewJFL As New StreamWriter(sNewJFL)
+        Dim iPieces As Integer = 0
+        Dim sPiece As String = ""
+        Dim lPiecePTs As New List(Of dPT3d)
+        Dim dRatingLengths As New Dictionary(Of String, Double)
+        Dim WritePiece = Sub()
+                             If sPiece = "" Then Exit Sub
+                             sPiece = ReplaceJSONfield("_GEOM", PolyLinetoWKT(lPiecePTs, False), sPiece)
+                             Dim sRating As String = dRatingLengths.OrderByDescending(Function(r) r.Value).First.Key
+                             If sRating <> "" Then sPiece = ReplaceJSONfield("Rating", sRating, sPiece)
+                             swNewJFL.WriteLine(sPiece)
+                             iPieces += 1
+                             sPiece = ""
+                         End Sub
+        For Each sLine As String In File.ReadAllLines(sJFL)
+            Dim sGEOM As String = ExtractJSONfield("_GEOM", sLine)
+            If Not sGEOM.StartsWith("LINESTRING") Then
+                swNewJFL.WriteLine(sLine)
+                Continue For
+            End If
+            If sPiece <> "" AndAlso (ExtractJSONfield(sGroupField, sLine) <> ExtractJSONfield(sGroupField, sPiece) Or CalcTotalLength(lPiecePTs, False) >= dLength) Then WritePiece()
+            If sPiece = "" Then
+                sPiece = sLine
+                lPiecePTs = New List(Of dPT3d)
+                dRatingLengths = New Dictionary(Of String, Double)
+            End If
+            Dim lPTs As New List(Of dPT3d)
+            WKTtoPTS(sGEOM, lPTs)
+            Dim sRating As String = ExtractJSONfield("Rating", sLine)
+            If Not dRatingLengths.ContainsKey(sRating) Then dRatingLengths(sRating) = 0
+            dRatingLengths(sRating) += CalcTotalLength(lPTs, False)
+            ' A segment that starts where the piece ends does not repeat that node.
+            If lPiecePTs.Count > 0 AndAlso GetDist(lPiecePTs.Last.X, lPiecePTs.Last.Y, lPTs(0).X, lPTs(0).Y) < 0.001 Then lPTs.RemoveAt(0)
+            lPiecePTs.AddRange(lPTs)
+        Next
+        WritePiece()
+        swNewJFL.Close()
+        Return iPieces
+    End Function
+
+    ''' <summary>
     ''' The codec is matched by FormatID. Nothing is returned when no codec matches.
     ''' </summary>
     Private Function GetEncoder(ByVal format As System.Drawing.Imaging.ImageFormat) As System.Drawing.Imaging.ImageCodecInfo
@@ -487,7 +590,8 @@ Partial Public Class frmUtils
         Directory.CreateDirectory(Path.GetDirectoryName(sTarget))
         ' The target is cleared first, so the File.Exists check below reflects this save only.
         DeleteFile(sTarget)
-        Dim bitsource As New Bitmap(sSource)
+        ' GDI+ opens and saves by path without Mono's path mapping, so the files go through streams.
+        Dim bitsource As New Bitmap(New MemoryStream(File.ReadAllBytes(sSource)))
         ' Both sides are scaled by the ratio and rounded, e.g. 4000x3000 at 0.5 gives 2000x1500. A
         ' ratio that rounds a side to 0 makes Bitmap throw.
         Dim bitTarget As Bitmap = New Bitmap(bitsource, New Size(CInt(bitsource.Width * dRatio), CInt(bitsource.Height * dRatio)))
@@ -497,8 +601,10 @@ Partial Public Class frmUtils
         ' Quality 50 is passed as a Long, as the quality parameter requires.
         Dim myEncoderParameterJ As New System.Drawing.Imaging.EncoderParameter(myEncoder2, 50&)
         myEncoderParametersJ.Param(0) = myEncoderParameterJ
-        bitTarget.Save(sTarget, encoderJ, myEncoderParametersJ)
-        ' Disposing releases the lock Bitmap holds on the source file.
+        Using fsTarget As New FileStream(sTarget, FileMode.Create)
+            bitTarget.Save(fsTarget, encoderJ, myEncoderParametersJ)
+        End Using
+        ' Disposing releases both bitmaps.
         bitTarget.Dispose() : bitsource.Dispose()
         bitTarget = Nothing : bitsource = Nothing
         If Not File.Exists(sTarget) Then Return False
@@ -506,7 +612,7 @@ Partial Public Class frmUtils
         Return True
     End Function
 
-    Private Sub lnkResample_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkResample_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkResample.LinkClicked
         Dim sSourceFolder As String = InputBox("Select JPG Folder", "K-Console", GetMyDaldarixDesktopDataFolder() & "\panoimages")
         If sSourceFolder = "" Then Exit Sub
         Dim sTargetFolder As String = InputBox("Select target JPG Folder", "K-Console", sSourceFolder.Replace("\RawData\", "\ProcessedData\"))
@@ -568,7 +674,7 @@ Partial Public Class frmUtils
         swNewJFL.Close()
     End Sub
 
-    Private Sub LinkLabel14_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel14_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel14.LinkClicked
         Dim sjFL As String = InputBox("Current JFL Folder", "K-Console", GetTempFolder() & "\drag.jfl")
         If sjFL = "" Then Exit Sub
         Dim sRefjFL As String = InputBox("Select Pano JFL", "K-Console", GetMyDaldarixFolder() & "\Source\Run 5\Run5.JFL")
@@ -579,7 +685,7 @@ Partial Public Class frmUtils
         MessageBox.Show("done!")
     End Sub
 
-    Private Sub LinkLabel15_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel15_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel15.LinkClicked
         Dim kmtTracker As New frmLiveTracker
         kmtTracker.Show()
     End Sub

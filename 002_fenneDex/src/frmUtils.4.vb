@@ -89,7 +89,7 @@ Partial Public Class frmUtils
         Next
     End Sub
 
-    Private Sub LinkLabel16_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel16_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel16.LinkClicked
         Dim sCSV As String = InputBox("Enter Patroller CSV", "Portal", "C:\k-matic\Docs\WebData\BRIRERA\BRIRERAPatrollers.csv")
         If sCSV = "" Then Exit Sub
         Dim sUserFolder As String = InputBox("Enter User Folder", "Portal", "C:\k-matic\Docs\WebData\BRIRERA\K-users\test")
@@ -105,7 +105,7 @@ Partial Public Class frmUtils
 #End Region
 
 #Region "remove delete flags ----------------------------------------------"
-    Private Sub LinkLabel17_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel17_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel17.LinkClicked
         Dim sClass As String = InputBox("Enter Class to clean of deleteflags", "Portal", "STREETNAMEPLATE")
         If sClass = "" Then Exit Sub
 
@@ -191,14 +191,14 @@ Partial Public Class frmUtils
             ResetSpecificJFLGeom(sJFL, sSent, sFixed)
         Next
     End Sub
-    Private Sub LinkLabel18_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel18_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel18.LinkClicked
         If MsgBox("Reset Inbox to Originally assigned Gemetries", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         ResetInboxGeoms()
     End Sub
 #End Region
 
 #Region "Convert Exported to JFL ----------------------------------------------"
-    Private Sub LinkLabel19_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel19_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel19.LinkClicked
         Dim sExFolder As String = InputBox("Enter Exported Data folder", "Portal", "E:\rubbish\brirera transfer\replay")
         If sExFolder = "" Then Exit Sub
         Dim myExported() As String = Directory.GetFiles(sExFolder, "*.exported")
@@ -223,7 +223,7 @@ Partial Public Class frmUtils
         Next
         Return Path.GetFileName(sFolder)
     End Function
-    Private Sub LinkLabel20_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel20_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel20.LinkClicked
         Dim sJPGfolder As String = InputBox("Select JPG Folder", "K-Console", "D:\My K-Matic Accounts\Telbera K-Matic\source\ProcessedData\Tellevex Reflectivity 2017\M4\CatsEye\MainLine\EB Centre")
         If sJPGfolder = "" Then Exit Sub
         Dim sGPSfile As String = InputBox("Select GPS Track", "K-Console", "D:\My K-Matic Accounts\Telbera K-Matic\source\ProcessedData\Tellevex Reflectivity 2017\M4\CatsEye\MainLine\EB Centre\EB Centre.JFL")
@@ -293,7 +293,7 @@ Partial Public Class frmUtils
 #End Region
 
 #Region "Assign JFL assets to parent JFL Inspections  ----------------------------------------------"
-    Private Sub LinkLabel21_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel21_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel21.LinkClicked
         Dim sInspect As String = InputBox("JFL Containing Inspections", "K-Util", "D:\My K-Matic Accounts\EvmeNex K-Matic\DesktopData\Inbox\Brivolix\anGullyInspect.jfl")
         If sInspect = "" Then Exit Sub
         Dim sAssets As String = InputBox("JFL Containong Assets", "K-Util", "D:\My K-Matic Accounts\EvmeNex K-Matic\DesktopData\Inbox\Brivolix\anGully.jfl")
@@ -361,7 +361,7 @@ Partial Public Class frmUtils
         Next
         oStream.Close()
     End Sub
-    Private Sub LinkLabel22_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel22_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel22.LinkClicked
         Dim sJFL As String = InputBox("JFL to Fix", , kmtUtils.GetConfigSetting("DROPPEDSOURCE"))
         If sJFL = "" Then Exit Sub
         ForceUniqueFOIDs(sJFL)
@@ -376,7 +376,7 @@ Partial Public Class frmUtils
         Dim sJFL As String = sFolder & "\SRVbtms.JFL"
         DBA.FastMapExport("SRVbtms", sJFL)
     End Sub
-    Private Sub LinkLabel23_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel23_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel23.LinkClicked
         Dim sMDB As String = InputBox("MDB", "", "C:\Rubbish\Branorio\SRVGreenkeeper.MDB")
         If sMDB = "" Then Exit Sub
         Dim sFolder As String = InputBox("MDB", "", "C:\Rubbish\Branorio")

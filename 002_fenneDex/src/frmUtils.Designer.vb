@@ -1,5 +1,21 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmUtils
     Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -978,4 +994,35 @@ Partial Class frmUtils
 
     End Sub
 
+    Friend WithEvents lnkGenPointInPoly As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblMultiSource As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblLocationDescs As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel6 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkTransfer As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkSegmentate As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkFindCoveringPolygon As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkBatchUpdate As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel7 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel8 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel9 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel10 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel12 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel11 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel13 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkDups As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkFindContaining As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkResample As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel14 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel15 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel16 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel17 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel18 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel19 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel20 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel21 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel22 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel23 As System.Windows.Forms.LinkLabel
 End Class

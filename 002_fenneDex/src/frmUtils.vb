@@ -33,6 +33,14 @@ Partial Public Class frmUtils
         MsgBox("done")
     End Sub
 
+    ''' <summary>
+    ''' Puts the ratings of the saved copy of a route back on the route: each feature of the route
+    ''' takes the Rating of the saved feature nearest to its middle.
+    ''' </summary>
+    Private Sub RegradeRatings(sSavedJFL As String, sRouteJFL As String)
+        ApplyRatingFromReferencePointJFL(sRouteJFL, sSavedJFL, "", sRouteJFL)
+    End Sub
+
     Private Sub GenerateMissingPhotoReport(sJFL As String)
         Dim oJFLreader As New StreamReader(sJFL)
         ' Both reports use fixed names in the temp folder and are overwritten on each run.
@@ -430,7 +438,7 @@ Partial Public Class frmUtils
         MessageBox.Show(nFeats & " Features Complete")
     End Sub
 
-    Private Sub lnkGenPointInPoly_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lnkGenPointInPoly_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkGenPointInPoly.LinkClicked
         Dim sJFL = InputBox("JFL Containing Polygon Data", "K-Util", GetTempFolder() & "\Drag.JFL")
         If sJFL = "" Then Exit Sub
 
@@ -446,7 +454,7 @@ Partial Public Class frmUtils
 
     End Sub
 
-    Private Sub lblMultiSource_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lblMultiSource_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblMultiSource.LinkClicked
         Dim oFTA As New DesktopExternalDataSource
         Dim sSQL As String = InputBox("Enter Multi Source SQL statement", "K-Util", "SELECT '<TABLE>',FOID FROM <TABLE>")
         If sSQL = "" Then Exit Sub
@@ -500,7 +508,7 @@ Partial Public Class frmUtils
 
     End Sub
 
-    Private Sub lblMissingDB_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub lblMissingDB_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblLocationDescs.LinkClicked
         Dim sJFL As String = InputBox("JFL Containing ALL Data", "K-Util", GetTempFolder() & "\Drag.JFL")
         Dim sMissingJFL As String = InputBox("New JFL Containing missin Data", "K-Util", GetTempFolder() & "\DragMissing.JFL")
 

@@ -17,12 +17,9 @@ Public Class MapToolsTests
 
     ' The map view of a new main window, showing the job.
     Private Function ShowJob(sJFL As String) As MapReview
-        Dim f As New frmMain
-        f.Show()
-        f.tabViews.SelectedTab = CType(f.viewMap.Parent, TabPage)
-        Application.DoEvents()
-        f.viewMap.OpenJobFile(sJFL)
-        Return f.viewMap
+        Dim view As MapReview = ShowMain().viewMap
+        view.OpenJobFile(sJFL)
+        Return view
     End Function
 
     Private Function ScreenAt(view As MapReview, dX As Double, dY As Double) As Point
@@ -308,6 +305,32 @@ Public Class MapToolsTests
         view.Button2.PerformClick()
         Assert.Equal("Fair", pelritoUtils.ExtractJSONfield("Rating", File.ReadAllLines(kmtDataEngine.GetCurrentJob()).Last))
         Assert.Equal("M7-1", view.lblSelectedFoid.Text)
+        CloseAllForms()
+    End Sub
+
+    <Fact>
+    Public Sub M25_M26_TheCustomersPanelAndTheUtilitiesButtonReachTheUtilitiesForm()
+        NewDataRoot()
+        pelritoUtils.SetConfigSetting("COMPANY", "TELBERA Roads")
+        Dim view As MapReview = ShowJob(WriteJob(pelritoUtils.GetMyDaldarixFolder(), "Job1", SIGN))
+        Assert.True(view.panelTelbera.Visible)
+        ' The link's job asks for the KMZ folder first; the prompt is left unanswered.
+        Dim sPrompt As String = ""
+        WhenShown(Function(x) x.Text = "K-Console", Sub(x)
+                                                        sPrompt = String.Join("|", x.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                                                        x.Close()
+                                                    End Sub)
+        ClickOn(view.lnkMkAlign)
+        Assert.Contains("Select KML Route  Folder", sPrompt)
+
+        Assert.False(view.Button1.Visible)
+        ClickOn(view.lnkMoreMapUtils)
+        Assert.True(view.Button1.Visible)
+        Assert.True(view.lnkMXProcess.Visible)
+        view.Button1.PerformClick()
+        Assert.Single(Application.OpenForms.OfType(Of frmUtils))
+        ClickOn(view.lnkMoreMapUtils)
+        Assert.False(view.Button1.Visible)
         CloseAllForms()
     End Sub
 

@@ -507,6 +507,45 @@ Partial Class MapReview
 
 #End Region
 
+#Region "Utilities"
+
+    ' The developer utilities (frmUtils), which refresh this map's external query panel.
+    Private Function NewUtils() As frmUtils
+        Dim f As New frmUtils
+        f.mySetMapReview(Me)
+        Return f
+    End Function
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        NewUtils().Show()
+    End Sub
+
+    Private Sub panelMoreUtils_VisibleChanged(sender As Object, e As EventArgs) Handles panelMoreUtils.VisibleChanged
+        Button1.Visible = panelMoreUtils.Visible
+        Button1.BringToFront()
+    End Sub
+
+    ' The customer's panel; each job asks for its folders.
+    Private Sub lnkMkAlign_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkMkAlign.LinkClicked
+        Using f As frmUtils = NewUtils()
+            f.mkAlignAndLogFromKML(kmtDataEngine.GetCurrentJob())
+        End Using
+    End Sub
+
+    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
+        Using f As frmUtils = NewUtils()
+            f.mkAlignFromGeoLOGS(kmtDataEngine.GetCurrentJob())
+        End Using
+    End Sub
+
+    Private Sub lnkRateReflect_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkRateReflect.LinkClicked
+        Using f As frmUtils = NewUtils()
+            f.RateAlignDirectlyFromKML(kmtDataEngine.GetCurrentJob())
+        End Using
+    End Sub
+
+#End Region
+
 #Region "Segment condition"
 
     ' A segment is a line with a Rating, or of a rating class (ReflectRating, CatsEyeRating).

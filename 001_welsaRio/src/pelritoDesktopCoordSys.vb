@@ -1,5 +1,5 @@
-' WGS84 latitude/longitude to a national grid: a 7-parameter Helmert shift to the grid's datum,
-' then Transverse Mercator. fenneDex reaches this namespace as kmtDesktopCoordSys.
+' WGS84 latitude/longitude to a national grid and back: a 7-parameter Helmert shift to the grid's
+' datum, then Transverse Mercator. fenneDex reaches this namespace as kmtDesktopCoordSys.
 Namespace Global.pelritoDesktopCoordSys
 
     Public Class DesktopCoordSysConverter
@@ -47,27 +47,41 @@ Namespace Global.pelritoDesktopCoordSys
             ToGrid(phi, lam, dE, dN)
         End Sub
 
-        ' WGS84 geodetic -> cartesian -> Helmert -> geodetic on the grid's ellipsoid.
-        Private Sub HelmertShift(ByRef phi As Double, ByRef lam As Double, ByRef h As Double)
-            Dim e2 As Double = 1 - (WGS84B * WGS84B) / (WGS84A * WGS84A)
-            Dim nu As Double = WGS84A / Math.Sqrt(1 - e2 * Math.Sin(phi) ^ 2)
+        ' The inverse: grid easting/northing to WGS84 (inverse Transverse Mercator, then the Helmert
+        ' shift with its signs reversed).
+        Public Sub ENZtoLatLngAlt(dE As Double, dN As Double, dZ As Double, ByRef dLat As Double, ByRef dLng As Double, ByRef dAlt As Double)
+            Dim phi, lam As Double
+            FromGrid(dE, dN, phi, lam)
+            dAlt = dZ
+            If _aHelmert IsNot Nothing Then HelmertShift(phi, lam, dAlt, True)
+            dLat = phi * 180 / Math.PI
+            dLng = lam * 180 / Math.PI
+        End Sub
+
+        ' WGS84 geodetic -> cartesian -> Helmert -> geodetic on the grid's ellipsoid; bInverse goes
+        ' from the grid's ellipsoid to WGS84 with the parameters' signs reversed.
+        Private Sub HelmertShift(ByRef phi As Double, ByRef lam As Double, ByRef h As Double, Optional bInverse As Boolean = False)
+            Dim aFrom As Double = WGS84A, bFrom As Double = WGS84B, aTo As Double = _dA, bTo As Double = _dB, k As Double = 1
+            If bInverse Then aFrom = _dA : bFrom = _dB : aTo = WGS84A : bTo = WGS84B : k = -1
+            Dim e2 As Double = 1 - (bFrom * bFrom) / (aFrom * aFrom)
+            Dim nu As Double = aFrom / Math.Sqrt(1 - e2 * Math.Sin(phi) ^ 2)
             Dim x As Double = (nu + h) * Math.Cos(phi) * Math.Cos(lam)
             Dim y As Double = (nu + h) * Math.Cos(phi) * Math.Sin(lam)
             Dim z As Double = ((1 - e2) * nu + h) * Math.Sin(phi)
 
             Dim sec As Double = Math.PI / (180 * 3600)
-            Dim rx As Double = _aHelmert(3) * sec, ry As Double = _aHelmert(4) * sec, rz As Double = _aHelmert(5) * sec
-            Dim s As Double = 1 + _aHelmert(6) / 1000000.0
-            Dim x2 As Double = _aHelmert(0) + s * (x - rz * y + ry * z)
-            Dim y2 As Double = _aHelmert(1) + s * (rz * x + y - rx * z)
-            Dim z2 As Double = _aHelmert(2) + s * (-ry * x + rx * y + z)
+            Dim rx As Double = k * _aHelmert(3) * sec, ry As Double = k * _aHelmert(4) * sec, rz As Double = k * _aHelmert(5) * sec
+            Dim s As Double = 1 + k * _aHelmert(6) / 1000000.0
+            Dim x2 As Double = k * _aHelmert(0) + s * (x - rz * y + ry * z)
+            Dim y2 As Double = k * _aHelmert(1) + s * (rz * x + y - rx * z)
+            Dim z2 As Double = k * _aHelmert(2) + s * (-ry * x + rx * y + z)
 
-            Dim e2b As Double = 1 - (_dB * _dB) / (_dA * _dA)
+            Dim e2b As Double = 1 - (bTo * bTo) / (aTo * aTo)
             Dim p As Double = Math.Sqrt(x2 * x2 + y2 * y2)
             lam = Math.Atan2(y2, x2)
             phi = Math.Atan2(z2, p * (1 - e2b))
             For i As Integer = 1 To 10
-                nu = _dA / Math.Sqrt(1 - e2b * Math.Sin(phi) ^ 2)
+                nu = aTo / Math.Sqrt(1 - e2b * Math.Sin(phi) ^ 2)
                 phi = Math.Atan2(z2 + e2b * nu * Math.Sin(phi), p)
             Next
             h = p / Math.Cos(phi) - nu
@@ -77,19 +91,12 @@ Namespace Global.pelritoDesktopCoordSys
         Private Sub ToGrid(phi As Double, lam As Double, ByRef dE As Double, ByRef dN As Double)
             Dim a As Double = _dA, b As Double = _dB, f0 As Double = _dF0
             Dim e2 As Double = 1 - (b * b) / (a * a)
-            Dim n As Double = (a - b) / (a + b)
             Dim sinPhi As Double = Math.Sin(phi), cosPhi As Double = Math.Cos(phi), tanPhi As Double = Math.Tan(phi)
             Dim nu As Double = a * f0 / Math.Sqrt(1 - e2 * sinPhi * sinPhi)
             Dim rho As Double = a * f0 * (1 - e2) / Math.Pow(1 - e2 * sinPhi * sinPhi, 1.5)
             Dim eta2 As Double = nu / rho - 1
 
-            Dim dp As Double = phi - _dLat0, sp As Double = phi + _dLat0
-            Dim m As Double = b * f0 * ((1 + n + 1.25 * n ^ 2 + 1.25 * n ^ 3) * dp _
-                - (3 * n + 3 * n ^ 2 + 21 / 8 * n ^ 3) * Math.Sin(dp) * Math.Cos(sp) _
-                + (15 / 8 * n ^ 2 + 15 / 8 * n ^ 3) * Math.Sin(2 * dp) * Math.Cos(2 * sp) _
-                - 35 / 24 * n ^ 3 * Math.Sin(3 * dp) * Math.Cos(3 * sp))
-
-            Dim i1 As Double = m + _dN0
+            Dim i1 As Double = Meridian(phi) + _dN0
             Dim i2 As Double = nu / 2 * sinPhi * cosPhi
             Dim i3 As Double = nu / 24 * sinPhi * cosPhi ^ 3 * (5 - tanPhi ^ 2 + 9 * eta2)
             Dim i3a As Double = nu / 720 * sinPhi * cosPhi ^ 5 * (61 - 58 * tanPhi ^ 2 + tanPhi ^ 4)
@@ -100,6 +107,43 @@ Namespace Global.pelritoDesktopCoordSys
             Dim dl As Double = lam - _dLng0
             dN = i1 + i2 * dl ^ 2 + i3 * dl ^ 4 + i3a * dl ^ 6
             dE = _dE0 + i4 * dl + i5 * dl ^ 3 + i6 * dl ^ 5
+        End Sub
+
+        ' The meridional arc from the origin's latitude to phi, scaled by the grid's scale factor.
+        Private Function Meridian(phi As Double) As Double
+            Dim n As Double = (_dA - _dB) / (_dA + _dB)
+            Dim dp As Double = phi - _dLat0, sp As Double = phi + _dLat0
+            Return _dB * _dF0 * ((1 + n + 1.25 * n ^ 2 + 1.25 * n ^ 3) * dp _
+                - (3 * n + 3 * n ^ 2 + 21 / 8 * n ^ 3) * Math.Sin(dp) * Math.Cos(sp) _
+                + (15 / 8 * n ^ 2 + 15 / 8 * n ^ 3) * Math.Sin(2 * dp) * Math.Cos(2 * sp) _
+                - 35 / 24 * n ^ 3 * Math.Sin(3 * dp) * Math.Cos(3 * sp))
+        End Function
+
+        ' Inverse Transverse Mercator (the same published series): the latitude whose meridional
+        ' arc gives the northing, then the easting's terms.
+        Private Sub FromGrid(dE As Double, dN As Double, ByRef phi As Double, ByRef lam As Double)
+            Dim a As Double = _dA, f0 As Double = _dF0
+            Dim e2 As Double = 1 - (_dB * _dB) / (a * a)
+            Dim phi1 As Double = (dN - _dN0) / (a * f0) + _dLat0
+            Do While Math.Abs(dN - _dN0 - Meridian(phi1)) >= 0.00001
+                phi1 += (dN - _dN0 - Meridian(phi1)) / (a * f0)
+            Loop
+            Dim sinPhi As Double = Math.Sin(phi1), tanPhi As Double = Math.Tan(phi1), secPhi As Double = 1 / Math.Cos(phi1)
+            Dim nu As Double = a * f0 / Math.Sqrt(1 - e2 * sinPhi * sinPhi)
+            Dim rho As Double = a * f0 * (1 - e2) / Math.Pow(1 - e2 * sinPhi * sinPhi, 1.5)
+            Dim eta2 As Double = nu / rho - 1
+
+            Dim i7 As Double = tanPhi / (2 * rho * nu)
+            Dim i8 As Double = tanPhi / (24 * rho * nu ^ 3) * (5 + 3 * tanPhi ^ 2 + eta2 - 9 * tanPhi ^ 2 * eta2)
+            Dim i9 As Double = tanPhi / (720 * rho * nu ^ 5) * (61 + 90 * tanPhi ^ 2 + 45 * tanPhi ^ 4)
+            Dim i10 As Double = secPhi / nu
+            Dim i11 As Double = secPhi / (6 * nu ^ 3) * (nu / rho + 2 * tanPhi ^ 2)
+            Dim i12 As Double = secPhi / (120 * nu ^ 5) * (5 + 28 * tanPhi ^ 2 + 24 * tanPhi ^ 4)
+            Dim i12a As Double = secPhi / (5040 * nu ^ 7) * (61 + 662 * tanPhi ^ 2 + 1320 * tanPhi ^ 4 + 720 * tanPhi ^ 6)
+
+            Dim dx As Double = dE - _dE0
+            phi = phi1 - i7 * dx ^ 2 + i8 * dx ^ 4 - i9 * dx ^ 6
+            lam = _dLng0 + i10 * dx - i11 * dx ^ 3 + i12 * dx ^ 5 - i12a * dx ^ 7
         End Sub
 
     End Class

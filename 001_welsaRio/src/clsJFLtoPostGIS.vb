@@ -58,6 +58,7 @@ Namespace Global.pelrito
         End Function
 
         ' Rows as JFL features: column 0 the FOID, column 1 the geometry as WKT, the rest attributes.
+        ' Values are read as text, so that a geometry column that "*" brings reads too.
         Public Function RebuildJFLfromPostGISDBquery(sConn As String, sTable As String, sClass As String, sSQL As String, sJFL As String) As Integer
             Dim iCount As Integer = 0
             Dim sFilterField As String = ""
@@ -65,7 +66,7 @@ Namespace Global.pelrito
             Try
                 Using cn As New NpgsqlConnection(sConn), writer As New IO.StreamWriter(sJFL)
                     cn.Open()
-                    Using cmd As New NpgsqlCommand(sSQL, cn), reader As NpgsqlDataReader = cmd.ExecuteReader()
+                    Using cmd As New NpgsqlCommand(sSQL, cn) With {.AllResultTypesAreUnknown = True}, reader As NpgsqlDataReader = cmd.ExecuteReader()
                         Do While reader.Read()
                             Dim sWKT As String = reader(1).ToString.Replace("((", "(").Replace("))", ")").Replace(", ", ",").Replace(" (", "(")
                             Dim sRecord As String = "{" & pelritoUtils.mkJSONpair("_CLASS", sClass) & "," & pelritoUtils.mkJSONpair("_FOID", reader(0).ToString) & "," &

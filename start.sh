@@ -17,15 +17,17 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1400x900x24 >/dev/null 2>&1 & sleep 1; }
 fi
-# The cloud folder's FTP server and the tracker stand-in (stubs/servers.sh, in <data root>/Servers),
-# stopped when the program ends, and the settings that point at them.
+# The cloud folder's FTP server and the tracker stand-in, which is also the WMS service
+# (stubs/servers.sh, in <data root>/Servers), stopped when the program ends, and the settings that
+# point at them.
 servers="$root/Servers"
 bash "$top/stubs/servers.sh" stop "$servers"
 bash "$top/stubs/servers.sh" start "$servers"
 trap 'bash "$top/stubs/servers.sh" stop "$servers"' EXIT
 cfg="$root/K-DesktopConfig.TXT"
 touch "$cfg"
-for kv in FTPHOST=127.0.0.1 FTPPORT="${CLOUDFTPPORT:-2121}" FTPUSER=fenne FTPPASSWORD=dex TRACKERSERVER="http://127.0.0.1:${TRACKERPORT:-8090}"; do
+for kv in FTPHOST=127.0.0.1 FTPPORT="${CLOUDFTPPORT:-2121}" FTPUSER=fenne FTPPASSWORD=dex TRACKERSERVER="http://127.0.0.1:${TRACKERPORT:-8090}" \
+    WMSSERVER="http://127.0.0.1:${TRACKERPORT:-8090}/wms?LAYERS=basemap&SRS=EPSG:27700"; do
   sed -i "/^${kv%%=*}:/d" "$cfg"
   echo "${kv%%=*}:\"${kv#*=}\"," >>"$cfg"
 done

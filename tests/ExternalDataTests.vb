@@ -8,7 +8,7 @@ Public Class ExternalDataTests
     ' The test PostGIS database; .ci/run makes it. PGTEST overrides it.
     Public Shared ReadOnly PostGIS As String = If(Environment.GetEnvironmentVariable("PGTEST"), "Host=127.0.0.1;Port=5432;Database=fdxtest;Username=fdx;Password=fdx")
 
-    Private Function MakeSources() As DesktopExternalDataSource
+    Friend Function MakeSources() As DesktopExternalDataSource
         NewDataRoot()
         Dim sData As String = pelritoUtils.GetMyDaldarixDesktopDataFolder()
         Using cn As New SQLiteConnection("Data Source=" & sData & "/Signs.sqlite")

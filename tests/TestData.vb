@@ -22,9 +22,9 @@ Public Module TestData
     End Function
 
     ' Points the config at the servers that stubs/servers.sh starts on this machine (.ci/run starts
-    ' them): FTP and SFTP for the cloud folder, and the tracker stand-in. The ports come from
-    ' CLOUDFTPPORT, CLOUDSFTPPORT and TRACKERPORT; the result is their folder, CLOUDSERVERS, which
-    ' holds Cloud, Mailbox and positions.csv.
+    ' them): FTP and SFTP for the cloud folder, and the tracker stand-in, which is also the WMS
+    ' service. The ports come from CLOUDFTPPORT, CLOUDSFTPPORT and TRACKERPORT; the result is their
+    ' folder, CLOUDSERVERS, which holds Cloud, Mailbox and positions.csv.
     Public Function UseTestServers() As String
         pelritoUtils.SetConfigSetting("FTPHOST", "127.0.0.1")
         pelritoUtils.SetConfigSetting("FTPPORT", EnvOr("CLOUDFTPPORT", "2121"))
@@ -35,6 +35,7 @@ Public Module TestData
         pelritoUtils.SetConfigSetting("SFTPUSER", "fdxcloud")
         pelritoUtils.SetConfigSetting("SFTPPASSWORD", "dex")
         pelritoUtils.SetConfigSetting("TRACKERSERVER", "http://127.0.0.1:" & EnvOr("TRACKERPORT", "8090"))
+        pelritoUtils.SetConfigSetting("WMSSERVER", "http://127.0.0.1:" & EnvOr("TRACKERPORT", "8090") & "/wms?LAYERS=basemap&SRS=EPSG:27700")
         Return EnvOr("CLOUDSERVERS", "/tmp/fdx-servers")
     End Function
 

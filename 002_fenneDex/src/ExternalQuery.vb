@@ -164,7 +164,7 @@ Public Class ExternalQuery
 
     End Sub
 
-    Private Sub AppendSpecifiedParamaters(sParams As List(Of String))
+    Friend Sub AppendSpecifiedParamaters(sParams As List(Of String))
 
         For Each ctrl As Control In groupParamaters.Controls
 

@@ -50,6 +50,7 @@ Public Class MapReview
     Private Sub ShowPanel(p As Panel)
         panelJobOpen.Visible = p Is panelJobOpen
         panelQuery.Visible = p Is panelQuery
+        panelExternalQuery.Visible = p Is panelQuery
         p.Location = New Point(SplitContainer.Left + 8, SplitContainer.Top + 8)
         p.BringToFront()
     End Sub
@@ -97,6 +98,7 @@ Public Class MapReview
         _sJobUser = sUser
         panelJobOpen.Visible = False
         panelQuery.Visible = False
+        panelExternalQuery.Visible = False
         lblMapStatusPrompt.Visible = False
         Redraw()
         RaiseEvent eSetOpenJobCaption(sCaption)
@@ -115,6 +117,7 @@ Public Class MapReview
         cboClass.Items.Clear()
         cboClass.Items.AddRange(New kmtDBaccess("").GetClassList().ToArray)
         If cboClass.Items.Count > 0 Then cboClass.SelectedIndex = 0
+        ShowExternalQuery()
     End Sub
 
     Private Sub chkDateRange_CheckedChanged(sender As Object, e As EventArgs) Handles chkDateRange.CheckedChanged
@@ -152,6 +155,7 @@ Public Class MapReview
 
     Friend Sub Redraw()
         _myMap.SetViewSize(picMap.Width, picMap.Height)
+        ViewChanged()
         If _bmpMap IsNot Nothing Then _bmpMap.Dispose()
         _bmpMap = _myMap.Render()
         picMap.Invalidate()
@@ -231,6 +235,7 @@ Public Class MapReview
     End Sub
 
     Private Sub ShowPhoto()
+        HideStreetView()
         picFullScreenPicture.Visible = _lstPhotos.Count > 0
         If picPreview.Image IsNot Nothing Then picPreview.Image.Dispose()
         picPreview.Image = Nothing

@@ -10,6 +10,9 @@ Public Class kmtMapEngine
     ' Features drawn with a halo (the selection, highlighted edits).
     Public lstHighlights As New List(Of kmtFeature)
     Public bLabelsOn As Boolean = True
+    ' The WMS background (MapReview.Web): an image of a box of the world, drawn under the features.
+    Public imgWMS As Image
+    Public rectWMS As kmtMaths.dRECT3d
     Private _lstSuppressed As New List(Of String)
     Private _dCentreX As Double
     Private _dCentreY As Double
@@ -126,6 +129,7 @@ Public Class kmtMapEngine
         Dim bmp As New Bitmap(_iWidth, _iHeight)
         Using g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
+            If imgWMS IsNot Nothing Then g.DrawImage(imgWMS, RectangleF.FromLTRB(WorldToScreen(rectWMS.pLL).X, WorldToScreen(rectWMS.pUR).Y, WorldToScreen(rectWMS.pUR).X, WorldToScreen(rectWMS.pLL).Y))
             g.SmoothingMode = SmoothingMode.AntiAlias
             For Each iType As Integer In {3, 2, 1}
                 For Each f As kmtFeature In lstFeatures.Where(Function(x) x.iFeaturetype = iType AndAlso Not isClassSuppressed(x.sCLASS))

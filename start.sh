@@ -29,4 +29,6 @@ for kv in FTPHOST=127.0.0.1 FTPPORT="${CLOUDFTPPORT:-2121}" FTPUSER=fenne FTPPAS
   sed -i "/^${kv%%=*}:/d" "$cfg"
   echo "${kv%%=*}:\"${kv#*=}\"," >>"$cfg"
 done
+# The folder that stands for the Windows Mobile device (stubs/DeviceRAPI); present when it exists.
+export DEVICEFOLDER="${DEVICEFOLDER-$root/Device}"
 cd "$app" && mono fenneDex.exe

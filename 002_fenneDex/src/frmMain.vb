@@ -7,6 +7,7 @@ Public Class frmMain
     Private _fTransition As New frmTransisition
     Friend WithEvents viewDashboard As New DashboardView
     Friend WithEvents viewMap As New MapReview
+    Friend WithEvents viewSync As New viewDeskTopSync
     Friend WithEvents viewReport As New viewReports
     Friend WithEvents viewSetting As New viewSettings
     Friend WithEvents viewForms As New viewFormDesigner
@@ -27,6 +28,8 @@ Public Class frmMain
         viewDashboard.myInit()
         AddView("Map", viewMap)
         viewMap.myInit()
+        AddView("Sync", viewSync)
+        viewSync.Init()
         AddView("Reports", viewReport)
         viewReport.MyInit()
         AddView("Form Designer", viewForms)
@@ -48,6 +51,41 @@ Public Class frmMain
 
     Private Sub viewMap_eSetOpenJobCaption(sCaption As String) Handles viewMap.eSetOpenJobCaption
         Me.Text = "Daldarix Desktop" & If(sCaption = "", "", " - " & sCaption)
+    End Sub
+
+    Private Sub viewMap_eSyncTimerNow() Handles viewMap.eSyncTimerNow
+        viewSync.TimerAutoMate_Tick(Nothing, Nothing)
+    End Sub
+
+    Private Sub viewSync_eShowBusy(bBusy As Boolean) Handles viewSync.eShowBusy
+        Me.Cursor = If(bBusy, Cursors.WaitCursor, Cursors.Default)
+    End Sub
+
+    Private Sub viewSync_eMaximiseApp() Handles viewSync.eMaximiseApp
+        Me.Show()
+        Me.WindowState = FormWindowState.Normal
+        Me.Activate()
+    End Sub
+
+    Private Sub viewSync_eMaximiseTab() Handles viewSync.eMaximiseTab
+        tabViews.SelectedTab = viewSync.Parent
+    End Sub
+
+    Private Sub viewSync_eAppExit() Handles viewSync.eAppExit
+        Me.Close()
+    End Sub
+
+    ' The DOCX export's map of a feature: its job with the feature highlighted, drawn by a map
+    ' engine of its own, so that the open job stays the current one.
+    Private Sub viewSync_eDOCXRequestMapEx(sJFL As String, sFOID As String, sImageFile As String) Handles viewSync.eDOCXRequestMapEx
+        Dim sOpenJob As String = kmtDataEngine.GetCurrentJob()
+        Dim oMap As New kmtMapEngine
+        oMap.LoadJFL(sJFL)
+        kmtUtils.SetConfigSetting("CURRENTJOB", sOpenJob)
+        oMap.lstHighlights.AddRange(oMap.lstFeatures.Where(Function(f) f.sFOID = sFOID))
+        oMap.SetViewSize(640, 480)
+        oMap.ZoomToExtents()
+        oMap.RenderToFile(sImageFile)
     End Sub
 
     Private Sub tabViews_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles tabViews.Selecting

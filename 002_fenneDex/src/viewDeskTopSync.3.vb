@@ -384,7 +384,7 @@ Partial Public Class viewDeskTopSync
             Exit Sub
         End If
 
-        Dim sInboxFolder As String = _sDataArea & "\inbox\" & sUser
+        Dim sInboxFolder As String = _sDataArea & "\Inbox\" & sUser
         ' CreateDirectory does nothing if the inbox already exists.
         System.IO.Directory.CreateDirectory(sInboxFolder)
         Dim iRet As Integer = CopyMultipleFilesFromDevice(sDeviceFolder, sInboxFolder, sUser)

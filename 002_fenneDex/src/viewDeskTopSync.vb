@@ -22,11 +22,11 @@ Imports System.ComponentModel.BackgroundWorker
 Partial Public Class viewDeskTopSync
     Inherits System.Windows.Forms.UserControl
 
-    Public Event eMaximiseApp As eMaximiseAppEventHandler
-    Public Event eMaximiseTab As eMaximiseTabEventHandler
-    Public Event eShowBusy As eShowBusyEventHandler
-    Public Event eAppExit As eAppExitEventHandler
-    Public Event eDOCXRequestMapEx As eDOCXRequestMapExEventHandler
+    Public Event eMaximiseApp()
+    Public Event eMaximiseTab()
+    Public Event eShowBusy(bBusy As Boolean)
+    Public Event eAppExit()
+    Public Event eDOCXRequestMapEx(sJFL As String, sFOID As String, sImageFile As String)
 
 
     Private _myrapi As RAPI

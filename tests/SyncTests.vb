@@ -164,7 +164,7 @@ Public Class SyncTests
 
     <Fact>
     Public Sub Y5_OutboxFilesBecomeJobsAndReceivedJobsAreExported()
-        Dim view As viewDeskTopSync = ShowSync("AUTOEXPORT=1", "FEATUREAUTOEXPORT=1", "VALIDATEFOIDFIELD=AssetID", "SERVERMODE=1",
+        Dim view As viewDeskTopSync = ShowSync("AUTOEXPORT=1", "MAINTAINDB=1", "FEATUREAUTOEXPORT=1", "VALIDATEFOIDFIELD=AssetID", "SERVERMODE=1",
                                                "ADMINEMAIL=admin@example.org", "SENDARRIVALNOTIFICATION=1", "IISSERVERURL=http://portal")
         pelritoUtils.SetConfigSetting("IISROOT", _sRoot & "/iis")
         Directory.CreateDirectory(_sData & "/Outbox/bob")
@@ -174,6 +174,7 @@ Public Class SyncTests
         WriteJob(sInbox & "/Job6.JFL", "bob", Feature("", "10/12/2026 09:00:00", "AssetID:""A6"","), "{_CLASS:""Pole"",_FOID:""P6"",_GEOM:""POINT(1 2)"",Height:""9""},")
         File.WriteAllText(sInbox & "/Job6.exporeq", "")
         File.WriteAllText(sInbox & "/Job6.featureexporeq", "")
+        File.WriteAllText(sInbox & "/Job6.inxreq", "")
 
         view.TimerAutoMate_Tick(Nothing, Nothing)
         Dim sJob As String = Directory.GetFiles(_sData & "/Outbox/bob", "*.JFL").Single()
@@ -189,6 +190,8 @@ Public Class SyncTests
         Assert.Contains("_FOID:""A6""", File.ReadAllText(sInbox & "/Job6.exported"))
         Assert.Empty(Directory.GetFiles(sInbox, "*req"))
         Assert.Contains("Job6 (Converted for bob)", view.lstReceived.Items.Cast(Of String))
+        ' The job was loaded into K-DB before the export, which marked its features.
+        Assert.Equal("1", KDB("SELECT exported FROM tblFeatures WHERE foid='P6'"))
         Dim sKey As String = Path.GetFileName(Directory.GetDirectories(_sRoot & "/iis").Single())
         Assert.True(File.Exists(_sRoot & "/iis/" & sKey & "/Job6.CSV"))
         Assert.Contains("http://portal/" & sKey, Mail("admin@example.org"))
@@ -212,7 +215,7 @@ Public Class SyncTests
 
     <Fact>
     Public Sub Y6_ReceivedJobsLoadOldestFirstAsReceivedOrFinished()
-        Dim view As viewDeskTopSync = ShowSync("MAINTAINDB=1", "JOBBASEDIMAGES=1")
+        Dim view As viewDeskTopSync = ShowSync("MAINTAINDB=1", "JOBBASEDIMAGES=1", "AUTOEXPORT=1")
         Dim sInbox As String = _sData & "/Inbox/bob"
         Directory.CreateDirectory(sInbox)
         File.WriteAllLines(sInbox & "/Job7.JFL", {"{Name:""Job7"",User:""bob"",emailto:""office@example.org""},",
@@ -222,10 +225,17 @@ Public Class SyncTests
         File.WriteAllText(sInbox & "/Job7.inxreq", "")
         File.WriteAllText(sInbox & "/Job8.inxreq", "")
         File.WriteAllText(pelritoUtils.GetMyDaldarixDesktopImageLibraryFolder() & "/P7.JPG", "jpeg")
+        ' A job exported first (Convert Now) is loaded from its exported copy.
+        WriteJob(sInbox & "/Job10.JFL", "bob", Feature("S10", "09/12/2026 09:00:00"))
+        File.WriteAllText(sInbox & "/Job10.exporeq", "")
+        File.WriteAllText(sInbox & "/Job10.inxreq", "")
+        ClickLink(view, "lnkConvert_LinkClicked")
+        Assert.True(File.Exists(sInbox & "/Job10.exported"))
 
         view.TimerAutoMate_Tick(Nothing, Nothing)
         Assert.Equal("Finished", KDB("SELECT jobstatus FROM tblJobs WHERE jobname='Job7'"))
         Assert.Equal("Received", KDB("SELECT jobstatus FROM tblJobs WHERE jobname='Job8'"))
+        Assert.Equal("Received", KDB("SELECT jobstatus FROM tblJobs WHERE jobname='Job10'"))
         Assert.Equal("Job7", KDB("SELECT job FROM tblFeatures WHERE foid='S7'"))
         Assert.True(File.Exists(pelritoUtils.GetMyDaldarixDesktopImageLibraryFolder() & "/Job7/P7.JPG"))
         Assert.Empty(Directory.GetFiles(sInbox, "*.inxreq"))

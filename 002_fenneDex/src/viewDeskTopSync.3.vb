@@ -210,7 +210,9 @@ Partial Public Class viewDeskTopSync
         Dim sl As New List(Of KeyValuePair(Of String, Date))
         For Each sFile In sFiles
             Dim sJFL As String = Path.ChangeExtension(sFile, ".JFL")
-            ' A request with no matching JFL is left out of the list entirely.
+            ' An exported job is loaded from its .exported copy, as LoadNewDataintoDBForSingleFile
+            ' does; a request with neither is left out of the list entirely.
+            If Not File.Exists(sJFL) Then sJFL = Path.ChangeExtension(sFile, ".exported")
             If Not File.Exists(sJFL) Then Continue For
             Dim sContent As String = File.ReadAllText(sJFL)
 

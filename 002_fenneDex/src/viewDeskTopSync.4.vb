@@ -56,8 +56,9 @@ Partial Public Class viewDeskTopSync
                 SendAnyDataToCloud()
             End If
             SendQueuedMessages()
-            ConvertNow()
+            ' Jobs are loaded before they are exported, so the export marks their features.
             LoadNewDataintoDBForAllUsers()
+            ConvertNow()
             Dim sAssignmentQuery As String = kmtUtils.GetConfigSetting("AUTOASSIGNMENTQUERY")
             If _bAutoAssignActive And sAssignmentQuery <> "" Then
                 Dim sJob As String = New DesktopExternalDataSource().BuildNextAssignment(sAssignmentQuery)

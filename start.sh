@@ -15,7 +15,7 @@ mkdir -p "$root/DesktopData"
 [ -f "$root/DesktopData/K-DB.sqlite" ] || sqlite3 "$root/DesktopData/K-DB.sqlite" < "$top/001_welsaRio/src/K-DB.sql"
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
-  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1400x900x24 >/dev/null 2>&1 & sleep 1; }
+  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1920x1200x24 >/dev/null 2>&1 & sleep 1; }
 fi
 # The cloud folder's FTP server and the tracker stand-in, which is also the WMS service
 # (stubs/servers.sh, in <data root>/Servers), stopped when the program ends, and the settings that

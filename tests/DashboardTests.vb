@@ -70,6 +70,10 @@ Public Class DashboardTests
         v.cboTaskStatusFilter.SelectedIndex = 3
         v.cboUserFilter.SelectedItem = "bob"
         Assert.Equal({"Job2 (bob)=1 1 Received & Finished"}, Points(v, "chartLocal3"))
+        ' A feature of interest counts that class only.
+        v.cboUserFilter.SelectedIndex = 0
+        v.cboFilterFeature.SelectedItem = "Sign"
+        Assert.Equal("Job1 (ann)=1 1 Received", Points(v, "chartLocal3")(0))
     End Sub
 
     <Fact>

@@ -35,6 +35,13 @@ Public Class ReportsTests
         Assert.Equal("DrillDown on Full Asset Collection Report for Sign", v.myDrillDown.lblTitle.Text)
         Assert.Equal({"S1", "S2"}, v.myDrillDown.gridReport.Rows.Cast(Of DataGridViewRow).Select(Function(x) x.Cells(0).Value.ToString).ToArray)
         Assert.Equal(r.Left + r.Width + 5, v.myDrillDown.Left)
+
+        ' The filter leaves the rows holding its text in every report; empty shows them all again.
+        v.txtFilter.Text = "sign"
+        Assert.Equal({"S1", "S2"}, r.gridReport.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Visible).Select(Function(x) x.Cells(0).Value.ToString).ToArray)
+        Assert.Equal(2, v.myDrillDown.gridReport.Rows.GetRowCount(DataGridViewElementStates.Visible))
+        v.txtFilter.Text = ""
+        Assert.Equal(11, r.gridReport.Rows.GetRowCount(DataGridViewElementStates.Visible))
     End Sub
 
 End Class

@@ -52,4 +52,40 @@ Public Class StartTests
         If Not bHadConfig Then File.Delete(sDefaultConfig)
     End Sub
 
+    <Fact>
+    Public Sub S1_TheLoginShowsTheAccountsNameAndASecondSaveKeepsTheSystemsList()
+        Dim sRoot As String = NewDataRoot()
+        Dim sApp As String = pelritoUtils.getAppPath()
+        File.WriteAllText(sApp & "/LoginReq.txt", "")
+        File.WriteAllLines(sApp & "/MultiRedirects.txt", {sRoot & "/A", sRoot & "/B"})
+        Dim f As New frmLogin
+        f.Show()
+        Application.DoEvents()
+        Assert.Equal(Environment.UserName, f.txtUsername.Text)
+        Assert.NotEqual("", f.txtUsername.Text)
+
+        ' Setup: a line added and saved twice leaves three systems.
+        f.txtSystems.Text &= sRoot & "/C"
+        Dim save = GetType(frmLogin).GetMethod("lnkSave_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        save.Invoke(f, {Nothing, Nothing})
+        save.Invoke(f, {Nothing, Nothing})
+        Assert.Equal({sRoot & "/A", sRoot & "/B", sRoot & "/C"}, File.ReadAllLines(sApp & "/MultiRedirects.txt"))
+        Assert.Equal(4, f.cboSystem.Items.Count)
+        CloseAllForms()
+        File.Delete(sApp & "/LoginReq.txt")
+        File.Delete(sApp & "/MultiRedirects.txt")
+    End Sub
+
+    <Fact>
+    Public Sub S1_TheMainWindowTakesTheScreenUnlessFullScreenIsOff()
+        NewDataRoot()
+        Dim f As frmMain = ShowMain()
+        Assert.Equal(Screen.PrimaryScreen.WorkingArea, f.Bounds)
+        CloseAllForms()
+        pelritoUtils.SetConfigSetting("RUN100", "0")
+        f = ShowMain()
+        Assert.NotEqual(Screen.PrimaryScreen.WorkingArea, f.Bounds)
+        CloseAllForms()
+    End Sub
+
 End Class

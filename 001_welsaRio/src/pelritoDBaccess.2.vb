@@ -1221,8 +1221,8 @@ Partial Public Class pelritoDBaccess
         For Each sSummary As String In lstResult
             Dim sJob As String = getCSVField(0, sSummary, ",")
             Dim sUser As String = getCSVField(2, sSummary, ",")
-            Dim sCountSQL As String = "SELECT count(*) FROM tblFeatures WHERE job=" & sqlTextDelim(sJob)
-            sCountSQL &= " OR job like " & sqlTextDelim(sJob & "%")
+            Dim sCountSQL As String = "SELECT count(*) FROM tblFeatures WHERE (job=" & sqlTextDelim(sJob)
+            sCountSQL &= " OR job like " & sqlTextDelim(sJob & "%") & ")"
             If sFeatureOfInterest <> "" Then
                 'DETECT feature of interest from JFL.
                 Dim sFOI As String = sFeatureOfInterest
@@ -1317,8 +1317,8 @@ Partial Public Class pelritoDBaccess
                     End If
                 End If
                 If bResult = True Then
-                    Dim sCountSQL As String = "SELECT count(*) FROM tblFeatures WHERE job=" & sqlTextDelim(sInitialJobName)
-                    sCountSQL &= " OR job like " & sqlTextDelim(sInitialJobName & "%")
+                    Dim sCountSQL As String = "SELECT count(*) FROM tblFeatures WHERE (job=" & sqlTextDelim(sInitialJobName)
+                    sCountSQL &= " OR job like " & sqlTextDelim(sInitialJobName & "%") & ")"
                     If sFeatureOfInterest <> "" Then
                         'DETECT feature of interest from JFL.
                         Dim sFOI As String = sFeatureOfInterest

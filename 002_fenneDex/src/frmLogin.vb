@@ -36,6 +36,7 @@ Public Class frmLogin
         cboSystem.Items.Clear()
         cboSystem.Items.Add("Personal")
         cboSystem.SelectedIndex = 0
+        txtSystems.Text = ""
 
         f = ReadCompleteFile(_sRedirectFile)
 
@@ -61,6 +62,7 @@ Public Class frmLogin
 
         Try
             txtUsername.Text = Environ("UserName")
+            If txtUsername.Text = "" Then txtUsername.Text = Environment.UserName
             txtUsername.Enabled = False
         Catch
             txtUsername.Text = "Unknown"

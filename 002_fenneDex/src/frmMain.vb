@@ -24,6 +24,8 @@ Public Class frmMain
             End If
         End If
 
+        ' Full Screen (RUN100, on unless "0"): the views are laid out for a large screen.
+        If kmtUtils.GetConfigSetting("RUN100") <> "0" Then Me.Bounds = Screen.PrimaryScreen.WorkingArea
         AddView("Dashboard", viewDashboard)
         viewDashboard.myInit()
         AddView("Map", viewMap)

@@ -118,9 +118,12 @@ Public Class viewReports
         End Select
         ' The drill-down belonged to a row of the reports just removed, so it is hidden.
         myDrillDown.Visible = False
+        txtFilter_TextChanged(Nothing, Nothing)
     End Sub
 
     Private Sub txtFilter_TextChanged(sender As Object, e As EventArgs) Handles txtFilter.TextChanged
-
+        For Each report As viewSingleReport In Me.Controls.OfType(Of viewSingleReport)()
+            report.Filter(txtFilter.Text)
+        Next
     End Sub
 End Class

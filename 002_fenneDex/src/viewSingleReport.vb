@@ -52,6 +52,17 @@ Public Class viewSingleReport
         InitSummaryReport(sTitle, iCols, sSource, sSQL, iMaxRows)
     End Sub
 
+    ' ---------------------------------------------------------------------------------------------------
+    ' procedure : Filter
+    ' Purpose   : Show only the rows with a value containing sText (all rows when it is empty)
+    ' ---------------------------------------------------------------------------------------------------
+    Public Sub Filter(ByVal sText As String)
+        gridReport.CurrentCell = Nothing
+        For Each row As DataGridViewRow In gridReport.Rows
+            row.Visible = row.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value).IndexOf(sText, StringComparison.OrdinalIgnoreCase) >= 0)
+        Next
+    End Sub
+
     Private Sub gridReport_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridReport.CellClick
         If e.RowIndex < 0 Then Exit Sub
         RaiseEvent eClickedReportRow(Me.Name, _sTitle, gridReport.Rows(e.RowIndex).Tag)

@@ -292,6 +292,22 @@ Public Class MapToolsTests
     End Sub
 
     <Fact>
+    Public Sub M24_HoleRotateReadsTheOrientationOfABigEndianExif()
+        Dim sPhoto As String = NewDataRoot() & "/MM.JPG"
+        Using bmp As New Bitmap(40, 20), ms As New MemoryStream
+            bmp.Save(ms, Imaging.ImageFormat.Jpeg)
+            ' An APP1 Exif segment in the "MM" byte order: one IFD entry, orientation 6 (turned right).
+            Dim aExif() As Byte = {&HFF, &HE1, 0, 34, &H45, &H78, &H69, &H66, 0, 0, &H4D, &H4D, 0, &H2A, 0, 0, 0, 8,
+                                   0, 1, 1, &H12, 0, 3, 0, 0, 0, 1, 0, 6, 0, 0, 0, 0, 0, 0}
+            File.WriteAllBytes(sPhoto, ms.ToArray.Take(2).Concat(aExif).Concat(ms.ToArray.Skip(2)).ToArray)
+        End Using
+        Assert.True(New clsImageRotate().RotateImageByExifOrientationData(sPhoto, sPhoto & "-up.JPG"))
+        Using img As Image = pelritoUtils.LoadImageFromFileNoLocking(sPhoto & "-up.JPG")
+            Assert.Equal(New Size(20, 40), img.Size)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub M23_ASegmentsConditionIsPickedInTheFeaturePane()
         Dim sSegment As String = KERB.Replace("Kerb", "ReflectRating").Replace("K1", "M7-1")
         Dim view As MapReview = ShowJob(WriteJob(NewDataRoot(), "Job1", SIGN, sSegment))

@@ -44,7 +44,9 @@ Public Class clsImageRotate
         ' time. Orientation 1 returns early and leaves the tag in place.
         If img.PropertyIdList.Contains(orientationId) Then
             Dim pi As PropertyItem = img.GetPropertyItem(orientationId)
-            rotateFlipType__1 = GetRotateFlipTypeByExifOrientationData(pi.Value(0))
+            ' The value is 16 bits, 1 to 8. libgdiplus gives its bytes in the file's byte order, so a
+            ' big-endian ("MM") file has the value in the second byte.
+            rotateFlipType__1 = GetRotateFlipTypeByExifOrientationData(If(pi.Value(0) = 0, pi.Value(1), pi.Value(0)))
             If rotateFlipType__1 = RotateFlipType.RotateNoneFlipNone Then
                 Return rotateFlipType__1
             End If

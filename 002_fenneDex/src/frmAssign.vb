@@ -140,7 +140,8 @@ Public Class frmAssign
         If Not IO.File.Exists(sSource) Then Return False
         ' Deleting the target first means the existence check below reflects only this save.
         kmtUtils.DeleteFile(sTarget)
-        Dim img As Bitmap = New Bitmap(sSource)
+        ' GDI+ opens and saves by path without Mono's path mapping, so the files go through streams.
+        Dim img As Bitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(sSource)))
         Dim myImageCodecInfo As Imaging.ImageCodecInfo
         Dim myEncoder As Imaging.Encoder
         Dim myEncoderParameter As Imaging.EncoderParameter
@@ -153,7 +154,9 @@ Public Class frmAssign
         ' Re-encodes as JPEG at quality 50 to shrink photos sent with the assignment.
         myEncoderParameter = New Imaging.EncoderParameter(myEncoder, 50)
         myEncoderParameters.Param(0) = myEncoderParameter
-        img.Save(sTarget, myImageCodecInfo, myEncoderParameters)
+        Using fsTarget As New IO.FileStream(sTarget, IO.FileMode.Create)
+            img.Save(fsTarget, myImageCodecInfo, myEncoderParameters)
+        End Using
         If Not IO.File.Exists(sTarget) Then Return False
         Return True
     End Function

@@ -333,7 +333,8 @@ Public Class frmKellysv2
         System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(sTarget))
         ' The old target is removed first so the existence check below reflects this save.
         DeleteFile(sTarget)
-        Dim oldImage As System.Drawing.Bitmap = New System.Drawing.Bitmap(sSource)
+        ' GDI+ opens and saves by path without Mono's path mapping, so the files go through streams.
+        Dim oldImage As System.Drawing.Bitmap = New System.Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(sSource)))
         Dim newImage As System.Drawing.Bitmap = New System.Drawing.Bitmap(oldImage, New System.Drawing.Size(oldImage.Width * dRatio, oldImage.Height * dRatio))
         Dim ImageCodecInfo As System.Drawing.Imaging.ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
         Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
@@ -341,7 +342,9 @@ Public Class frmKellysv2
         ' Output is always saved at JPEG quality 50.
         Dim myEncoderParameter As System.Drawing.Imaging.EncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, 50L)
         myEncoderParameters.Param(0) = myEncoderParameter
-        newImage.Save(sTarget, ImageCodecInfo, myEncoderParameters)
+        Using fsTarget As New System.IO.FileStream(sTarget, System.IO.FileMode.Create)
+            newImage.Save(fsTarget, ImageCodecInfo, myEncoderParameters)
+        End Using
         newImage.Dispose()
         oldImage.Dispose()
         newImage = Nothing

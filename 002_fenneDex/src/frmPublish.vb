@@ -321,14 +321,17 @@ Public Class frmPublish
         For Each _file In sBmpFiles
             ' BMPs of 1024 bytes or less are skipped and leave a gap in the frame sequence.
             If GetFileLength(_file) > 1024 Then  ' if file is not corrupt (less than 1k is the issue)
-                bitImage = New Bitmap(_file)
+                ' GDI+ opens and saves by path without Mono's path mapping, so the files go through streams.
+                bitImage = New Bitmap(New MemoryStream(File.ReadAllBytes(_file)))
                 bitCropImage = New Bitmap(800, 320)
                 bitG = Graphics.FromImage(bitCropImage)
                 ' The whole source image is scaled into 800x320 rather than cut. Any source that
                 ' is not 2.5:1 is stretched.
                 bitG.DrawImage(bitImage, New Rectangle(0, 0, bitCropImage.Width, bitCropImage.Height), New Rectangle(0, 0, bitImage.Width, bitImage.Height), GraphicsUnit.Pixel)
                 bitG.Dispose()
-                bitCropImage.Save(sJpgFolder & "\" & Path.GetFileNameWithoutExtension(_file) & ".JPG", ImageFormat.Jpeg)
+                Using fsJpg As New FileStream(sJpgFolder & "\" & Path.GetFileNameWithoutExtension(_file) & ".JPG", FileMode.Create)
+                    bitCropImage.Save(fsJpg, ImageFormat.Jpeg)
+                End Using
             End If
         Next
 

@@ -122,7 +122,8 @@ Public Class frmRate
     End Sub
     Private Sub LoadMXJPG(sMXJpg As String)
         Try
-            Dim bmpMX As New Bitmap(sMXJpg)
+            ' GDI+ opens by path without Mono's path mapping, so the file goes through a stream.
+            Dim bmpMX As New Bitmap(New MemoryStream(File.ReadAllBytes(sMXJpg)))
             Dim g As Graphics
             ' Drawing goes onto the control surface, not into Image, so a repaint can clear it;
             ' clicking the box redraws from Tag.
@@ -179,7 +180,7 @@ Public Class frmRate
         Dim sFile As String = _sJPGSFiles(i)
         If Not IO.File.Exists(sFile) Then Return
         lblPhoto.Text = Path.GetFileName(sFile)
-        PictureBox1.Image = New Bitmap(sFile)
+        PictureBox1.Image = New Bitmap(New MemoryStream(File.ReadAllBytes(sFile)))
         lblCount.Text = (i + 1).ToString & "/" & _iCount.ToString
         LoadMXImage(sFile)
 

@@ -145,7 +145,8 @@ Module gtmkMapUtils
     End Function
     Private Function GetImageExtents(ByVal sFile As String, ByRef Xpixs As Integer, ByRef Ypixs As Integer) As Boolean
         Try
-            Dim bmpImage As New Bitmap(sFile)
+            ' GDI+ opens by path without Mono's path mapping, so the file goes through a stream.
+            Dim bmpImage As New Bitmap(New MemoryStream(File.ReadAllBytes(sFile)))
             Xpixs = bmpImage.Width
             Ypixs = bmpImage.Height
             'this.dispose is IMPORTANT...otherwise file remains locked

@@ -292,6 +292,34 @@ Public Class MapToolsTests
     End Sub
 
     <Fact>
+    Public Sub M23_ProcessTrajectoryHalvesThePanoramasAndKeepsEachPartsUnderItsNewNames()
+        Dim sRoot As String = NewDataRoot()
+        pelritoUtils.SetConfigSetting("KELLYROOTRAW", sRoot & "/raw")
+        pelritoUtils.SetConfigSetting("KELLYROOTPROCESSED", sRoot & "/processed")
+        Dim sLane As String = sRoot & "/raw/Proj1/A1/MX7/MainLine/EB"
+        For Each sFolder As String In {sLane, sLane & "/P2"}
+            Directory.CreateDirectory(sFolder)
+            File.WriteAllLines(sFolder & "/panorama1.csv", {"ID,File,X,Y", "1," & Path.GetFileName(sFolder) & "\pano_000001.jpg,300000,250000"})
+            Using bmp As New Bitmap(40, 20)
+                bmp.Save(sFolder & "/pano_000001.jpg", Imaging.ImageFormat.Jpeg)
+            End Using
+        Next
+        ClickOn(ShowJob(WriteJob(sRoot, "Job1", KERB)).lnkMXProcess)
+        Dim f As frmKellysv2 = OpenForm(Of frmKellysv2)()
+        f.cboProjects.Text = "Proj1"
+        ClickOn(f.lblProcessingMX)
+        f.dgMX.Rows(0).Selected = True
+        f.mnuProcessTraject.PerformClick()
+        For Each sName As String In {"pano_000001.JPG", "P2_000001.JPG"}
+            Using img As Image = pelritoUtils.LoadImageFromFileNoLocking(sRoot & "/processed/Proj1/A1/MX7/MainLine/EB/" & sName)
+                Assert.Equal(New Size(20, 10), img.Size)
+            End Using
+        Next
+        Assert.True(File.Exists(sLane & "/P2/P2_000001.jpg"))
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub M24_HoleRotateReadsTheOrientationOfABigEndianExif()
         Dim sPhoto As String = NewDataRoot() & "/MM.JPG"
         Using bmp As New Bitmap(40, 20), ms As New MemoryStream

@@ -86,4 +86,11 @@ Public Class UtilsTests
         Assert.Equal(750000, dN, 3)
     End Sub
 
+    <Fact>
+    Public Sub AFileRenamedOntoItselfIsKept()
+        Dim sFile As String = Path.GetTempFileName()
+        Assert.True(pelritoUtils.RenameFile(sFile, sFile))
+        Assert.True(File.Exists(sFile))
+    End Sub
+
 End Class

@@ -326,6 +326,8 @@ Public Module pelritoUtils
 
     Public Function RenameFile(sOldPath As String, sNewPath As String) As Boolean
         Try
+            ' A file renamed onto itself stays; deleting the destination would delete it.
+            If sOldPath.Replace("\", "/").ToUpper = sNewPath.Replace("\", "/").ToUpper Then Return True
             DeleteFile(sNewPath)
             File.Move(sOldPath, sNewPath)
             Return True

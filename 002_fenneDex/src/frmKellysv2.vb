@@ -797,7 +797,7 @@ Public Class frmKellysv2
         System.IO.File.WriteAllText(sPanoCSV, sCSV)
         Dim files() As String = System.IO.Directory.GetFiles(sPartfolder, "pano_*.jpg")
         For Each sImg In files
-            Dim sImgNew As String = sImg.Replace("\pano_", "\" & sMXFolder & "_")
+            Dim sImgNew As String = sPartfolder & "\" & sMXFolder & "_" & System.IO.Path.GetFileName(sImg).Substring(5)
             RenameFile(sImg, sImgNew)
         Next
         Return sPanoCSV

@@ -213,6 +213,29 @@ Public Class SyncTests
         CloseAllForms()
     End Sub
 
+    ' Files from other programs have lower-case extensions: each set is found and moved whole.
+    <Fact>
+    Public Sub Y5_LowerCaseShapefileAndMapInfoSetsAreConvertedOnceAndLeaveTheOutbox()
+        Dim view As viewDeskTopSync = ShowSync()
+        Dim sOutbox As String = _sData & "/Outbox/bob"
+        Directory.CreateDirectory(sOutbox & "/Road1")
+        Dim pt As New NetTopologySuite.Geometries.Point(5, 6)
+        NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures({New NetTopologySuite.Features.Feature(pt, New NetTopologySuite.Features.AttributesTable From {{"Kind", "Valve"}})}, sOutbox & "/Road1/pipes.shp", Nothing, Nothing)
+        File.WriteAllLines(sOutbox & "/parks.mif", {"Version 300", "Delimiter "",""", "Columns 1", "  Name Char(10)", "Data", "Point 1 2"})
+        File.WriteAllLines(sOutbox & "/parks.mid", {"""Oak"""})
+
+        view.TimerAutoMate_Tick(Nothing, Nothing)
+        Assert.Contains("2 File(s) Converted in bob's Outbox", view.textProgress.Text)
+        Assert.Contains("Valve", File.ReadAllText(sOutbox & "/Road1.JFL"))
+        Assert.Contains("Oak", File.ReadAllText(Directory.GetFiles(sOutbox, "parks_*.JFL").Single()))
+        Assert.Equal({"parks.mid", "parks.mif"}, Directory.GetFiles(_sData & "/Recycle/bob").Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
+        Assert.Equal(3, Directory.GetFiles(_sData & "/Recycle/bob/Road1").Length)
+        Assert.False(File.Exists(sOutbox & "/Road1/pipes.shp"))
+        view.TimerAutoMate_Tick(Nothing, Nothing)
+        Assert.DoesNotContain("Converted", view.textProgress.Text)
+        CloseAllForms()
+    End Sub
+
     <Fact>
     Public Sub Y6_ReceivedJobsLoadOldestFirstAsReceivedOrFinished()
         Dim view As viewDeskTopSync = ShowSync("MAINTAINDB=1", "JOBBASEDIMAGES=1", "AUTOEXPORT=1")

@@ -25,7 +25,8 @@ Namespace Global.pelritoDesktopCoordSys
                 Case "INTEGRATED IRELAND ITM"
                     SetGrid(WGS84A, WGS84B, "", 53.5, -8, 0.99982, 600000, 750000)
                 Case Else
-                    Dim f As String = sDatFile
+                    ' The file is found whatever the case of its name.
+                    Dim f As String = If(pelritoUtils.GetFilesAnyCase(IO.Path.GetDirectoryName(sDatFile), IO.Path.GetFileName(sDatFile)).FirstOrDefault, sDatFile)
                     SetGrid(ToDouble(pelritoUtils.GetSetting("ELLIPSOIDA", f, -1)), ToDouble(pelritoUtils.GetSetting("ELLIPSOIDB", f, -1)), pelritoUtils.GetSetting("HELMERT", f, -1),
                             ToDouble(pelritoUtils.GetSetting("ORIGINLAT", f, -1)), ToDouble(pelritoUtils.GetSetting("ORIGINLNG", f, -1)), ToDouble(pelritoUtils.GetSetting("SCALE", f, -1)),
                             ToDouble(pelritoUtils.GetSetting("FALSEEASTING", f, -1)), ToDouble(pelritoUtils.GetSetting("FALSENORTHING", f, -1)))

@@ -340,6 +340,15 @@ Public Module pelritoUtils
         Return Directory.GetFiles(sFolder, sWildcard).Length
     End Function
 
+    ' The folder's files whose names match the wildcard pattern (* and ?) whatever the letter case:
+    ' file names are case-sensitive on Linux. A file named as the pattern but for the case of its
+    ' extension comes first. A missing folder has none.
+    Public Function GetFilesAnyCase(sFolder As String, sPattern As String) As String()
+        If Not Directory.Exists(sFolder) Then Return New String() {}
+        Dim re As New Regex("^" & Regex.Escape(sPattern).Replace("\*", ".*").Replace("\?", ".") & "$", RegexOptions.IgnoreCase)
+        Return Directory.GetFiles(sFolder).Where(Function(s) re.IsMatch(Path.GetFileName(s))).OrderBy(Function(s) Path.GetFileNameWithoutExtension(s) <> Path.GetFileNameWithoutExtension(sPattern)).ToArray()
+    End Function
+
     Public Function GetFileLength(sFile As String) As Long
         If Not File.Exists(sFile) Then Return -1
         Return New FileInfo(sFile).Length

@@ -120,7 +120,9 @@ Public Class JFLtoASCII
     ''' </summary>
     Public Function ConvertMIDMIFtoJFL(sMID As String, sJFL As String, sUser As String) As Boolean
         Try
-            Dim sMIF() As String = File.ReadAllLines(Path.ChangeExtension(sMID, ".MIF"))
+            ' The pair's files are those found beside sMID, whatever the case of their extensions.
+            Dim sFolder As String = Path.GetDirectoryName(sMID), sName As String = Path.GetFileNameWithoutExtension(sMID)
+            Dim sMIF() As String = File.ReadAllLines(If(GetFilesAnyCase(sFolder, sName & ".MIF").FirstOrDefault, Path.ChangeExtension(sMID, ".MIF")))
             Dim sDelim As String = vbTab
             Dim bLatLng As Boolean = False
             Dim lstNames As New List(Of String)
@@ -140,7 +142,7 @@ Public Class JFLtoASCII
                     Next
                 End If
             Loop
-            Dim lstRows As List(Of String()) = ReadDelimited(Path.ChangeExtension(sMID, ".MID"), sDelim)
+            Dim lstRows As List(Of String()) = ReadDelimited(If(GetFilesAnyCase(sFolder, sName & ".MID").FirstOrDefault, Path.ChangeExtension(sMID, ".MID")), sDelim)
             Dim aNames() As String = lstNames.ToArray
             Dim iFOID As Integer = FindColumn(aNames, Regex.Escape(GetConfigSetting("IMPORTCSVFOIDFIELD")))
             Dim sClass As String = FileTitle(sMID)
@@ -396,7 +398,7 @@ Public Class JFLtoASCII
     Public Function ConvertJFLtoMIDMIF(sJFL As String, sOutFolder As String) As Boolean
         Try
             Dim lstHeader As New List(Of String) From {"Version 300", "Charset ""WindowsLatin1""", "Delimiter "","""}
-            For Each sLine As String In ReadAllLines(GetMyDaldarixFolder() & "\Resources\" & GetConfigSetting("GPSMAPINFOPROJECTION") & ".mif")
+            For Each sLine As String In ReadAllLines(GetFilesAnyCase(GetMyDaldarixFolder() & "\Resources", GetConfigSetting("GPSMAPINFOPROJECTION") & ".mif").FirstOrDefault)
                 Dim sKey As String = getCSVField(0, sLine.Trim, " ").ToUpper
                 If sKey = "COLUMNS" OrElse sKey = "DATA" Then Exit For
                 If Not {"", "VERSION", "CHARSET", "DELIMITER"}.Contains(sKey) Then lstHeader.Add(sLine)

@@ -69,7 +69,7 @@ Public Class JFLtoSHP
     Public Function ConvertJFLtoSHP(sJFL As String, sOutFolder As String, bOverwrite As Boolean) As Integer
         Dim iCount As Integer = 0
         Try
-            Dim sPRJ As String = ReadCompleteFile(GetMyDaldarixFolder() & "\Resources\" & GetConfigSetting("GPSPROJECTION") & ".prj")
+            Dim sPRJ As String = ReadCompleteFile(GetFilesAnyCase(GetMyDaldarixFolder() & "\Resources", GetConfigSetting("GPSPROJECTION") & ".prj").FirstOrDefault)
             Dim lstFeatures As List(Of JFLtoASCII.JFLFeature) = JFLtoASCII.ReadFeatures(sJFL, JFLtoASCII.PhotoOptions(sOutFolder))
             For Each grpClass In lstFeatures.Where(Function(f) f.lstNodes.Count > 0).GroupBy(Function(f) f.sClass)
                 Dim lstDefs As New List(Of ExportHelper.FieldDefEntry)

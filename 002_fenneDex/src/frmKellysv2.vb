@@ -184,8 +184,8 @@ Public Class frmKellysv2
 
             ' RawData needs more than 10 BMPs and Prepared more than 10 JPGs, so a lane holding a
             ' few test images still shows as not done.
-            If GetFileCount(sLane, "*.BMP") > 10 Then bCopied = True
-            If GetFileCount(sLane, "*.LOG") > 0 Then bLoggsCopied = True
+            If GetFilesAnyCase(sLane, "*.BMP").Length > 10 Then bCopied = True
+            If GetFilesAnyCase(sLane, "*.LOG").Length > 0 Then bLoggsCopied = True
 
 
             Dim sProcessedCatsEyeFolder As String = _sRootPROCESSED & "\" & cboProjects.Text & "\" & sRoad & "\CatsEye\" & sSec & "\" & sLan
@@ -211,7 +211,7 @@ Public Class frmKellysv2
             Dim sLan As String = GetFolderLevel(0, sLane)
             Dim bCopied As Boolean = False
             Dim bProcessed As Boolean = False
-            If GetFileCount(sLane, "*.KMZ") > 0 Then bCopied = True
+            If GetFilesAnyCase(sLane, "*.KMZ").Length > 0 Then bCopied = True
 
             Dim sProcessedPath As String = _sRootPROCESSED & "\" & cboProjects.Text & "\" & sRoad & "\Reflectivity\" & sSec & "\" & sLan
             If GetFileCount(sProcessedPath, "*.JFL") > 0 Then bProcessed = True
@@ -237,7 +237,7 @@ Public Class frmKellysv2
             Dim bProcessed As Boolean = False
 
             ' Only files directly in the lane folder count; part subfolders are not checked.
-            If GetFileCount(sLane, "*.JPG") > 0 And GetFileCount(sLane, "panorama1.csv") > 0 Then bCopied = True
+            If GetFilesAnyCase(sLane, "*.JPG").Length > 0 And GetFileCount(sLane, "panorama1.csv") > 0 Then bCopied = True
 
             Dim sProcessedPath As String = _sRootPROCESSED & "\" & cboProjects.Text & "\" & sRoad & "\MX7\" & sSec & "\" & sLan
             If GetFileCount(sProcessedPath, "*.JPG") > 0 Then bProcessed = True
@@ -425,7 +425,7 @@ Public Class frmKellysv2
     ''' </summary>
     Private Function LoadAllGPSTracks(sFolder As String) As List(Of String)
         Dim sReturnLines As New List(Of String)
-        Dim sLogs() As String = System.IO.Directory.GetFiles(sFolder, "*.LOG")
+        Dim sLogs() As String = GetFilesAnyCase(sFolder, "*.LOG")
         For Each sLog In sLogs
             Dim lines() As String = System.IO.File.ReadAllLines(sLog)
             sReturnLines.Add("***LOGSTART***," & System.IO.Path.GetFileNameWithoutExtension(sLog))
@@ -689,7 +689,7 @@ Public Class frmKellysv2
         sLineType = sRoadSection
 
         Dim idx As Integer = 0
-        Dim files() As String = System.IO.Directory.GetFiles(sInput, "*.BMP")
+        Dim files() As String = GetFilesAnyCase(sInput, "*.BMP")
         Dim dCamToGPSOffset As Double = ToDouble(txtCamToGPSOffset.Text)
         Dim dtNow As Long = DateTime.Now.Ticks
         For Each sBMP As String In files
@@ -772,7 +772,7 @@ Public Class frmKellysv2
         Dim sRawFolder As String = _sRootRAW & "\" & cboProjects.Text & "\" & sRoad & "\Reflectivity\" & sSection & "\" & sLane
         Dim sProcessedPath As String = _sRootPROCESSED & "\" & cboProjects.Text & "\" & sRoad & "\Reflectivity\" & sSection & "\" & sLane
         ' Each KMZ becomes its own JFL, named after the KMZ, in the processed lane folder.
-        Dim files() As String = System.IO.Directory.GetFiles(sRawFolder, "*.kmz")
+        Dim files() As String = GetFilesAnyCase(sRawFolder, "*.kmz")
         Dim J As New JFLtoASCII
         For Each sRawKMZ In files
             Dim sJFLPath As String = sProcessedPath & "\" & System.IO.Path.GetFileNameWithoutExtension(sRawKMZ) & ".JFL"

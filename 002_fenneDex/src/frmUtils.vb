@@ -14,11 +14,11 @@ Partial Public Class frmUtils
         Dim sRoute As String = InputBox("Enter Single Route", "", "N03")
 
 
-        For Each sJFLsaved As String In Directory.GetFiles(sSavedFolder, "*.jfl")
+        For Each sJFLsaved As String In GetFilesAnyCase(sSavedFolder, "*.jfl")
             ' With a single route given, the loop only supplies the folder: that route's file is
             ' processed once and the loop exits, and nothing runs if the saved folder holds no
-            ' .jfl file.
-            If sRoute <> "" Then sJFLsaved = Path.GetDirectoryName(sJFLsaved) & "\" & sRoute & ".JFL"
+            ' .jfl file. The route's file is found whatever the case of its name.
+            If sRoute <> "" Then sJFLsaved = If(GetFilesAnyCase(sSavedFolder, sRoute & ".JFL").FirstOrDefault, Path.GetDirectoryName(sJFLsaved) & "\" & sRoute & ".JFL")
 
             ' The target is the file of the same name in the RAWROUTES folder.
             Dim sJFLrawroutes As String = sRawroutes & "\" & Path.GetFileName(sJFLsaved)
@@ -80,7 +80,7 @@ Partial Public Class frmUtils
         End While
 
         ' This counts every JPG in the library folder, so it need not match the database count.
-        nPhotosInLib = GetFileCount(sLibFolder, "*.JPG")
+        nPhotosInLib = GetFilesAnyCase(sLibFolder, "*.JPG").Length
 
 
         oRepWriter.WriteLine("")
@@ -385,7 +385,9 @@ Partial Public Class frmUtils
         ' Tiles are written with AppendToFile, so old tile files must go first or a second run
         ' would duplicate every feature; index.inx does not match these patterns or the *.JFL scan
         ' used for the index.
-        DeleteFiles(sFolder, "*.jfl")
+        For Each sOldTile As String In GetFilesAnyCase(sFolder, "*.jfl")
+            DeleteFile(sOldTile)
+        Next
         DeleteFiles(sFolder, "*.tmp")
 
         While True

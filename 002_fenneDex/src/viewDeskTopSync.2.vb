@@ -222,16 +222,17 @@ Partial Public Class viewDeskTopSync
     End Function
 
     Private Sub MoveESRIFiles(sfile As String, smoveToFolder As String)
-        ' The companion files are found by extension, so any member of the set can be passed.
-        kmtUtils.MoveFile(Path.ChangeExtension(sfile, ".SHP"), smoveToFolder)
-        kmtUtils.MoveFile(Path.ChangeExtension(sfile, ".SHX"), smoveToFolder)
-        kmtUtils.MoveFile(Path.ChangeExtension(sfile, ".DBF"), smoveToFolder)
-        kmtUtils.MoveFile(Path.ChangeExtension(sfile, ".PRJ"), smoveToFolder)
+        ' The companion files are found by extension, whatever its case, so any member of the set
+        ' can be passed.
+        For Each sFound As String In kmtUtils.GetFilesAnyCase(Path.GetDirectoryName(sfile), Path.GetFileNameWithoutExtension(sfile) & ".*")
+            If {".SHP", ".SHX", ".DBF", ".PRJ"}.Contains(Path.GetExtension(sFound).ToUpper) Then kmtUtils.MoveFile(sFound, smoveToFolder)
+        Next
     End Sub
 
     Private Sub MoveMAPINFOFiles(sfile As String, smoveToFolder As String)
-        kmtUtils.MoveFile(Path.ChangeExtension(sfile, ".MID"), smoveToFolder)
-        kmtUtils.MoveFile(Path.ChangeExtension(sfile, ".MIF"), smoveToFolder)
+        For Each sFound As String In kmtUtils.GetFilesAnyCase(Path.GetDirectoryName(sfile), Path.GetFileNameWithoutExtension(sfile) & ".*")
+            If {".MID", ".MIF"}.Contains(Path.GetExtension(sFound).ToUpper) Then kmtUtils.MoveFile(sFound, smoveToFolder)
+        Next
     End Sub
 
     Private Function JobSufix() As String

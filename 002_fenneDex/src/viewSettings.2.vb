@@ -803,7 +803,7 @@ Partial Public Class viewSettings
 
     Private Sub cboProjectionsMapinfo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProjectionsMapinfo.SelectedIndexChanged
         ' The CoordSys line of the chosen Resources\<name>.mif becomes the MID/MIF header.
-        Dim sMIF As String = pelritoUtils.GetMyDaldarixFolder() & "\Resources\" & cboProjectionsMapinfo.Text & ".mif"
+        Dim sMIF As String = pelritoUtils.GetFilesAnyCase(pelritoUtils.GetMyDaldarixFolder() & "\Resources", cboProjectionsMapinfo.Text & ".mif").FirstOrDefault
         For Each sLine As String In pelritoUtils.ReadAllLines(sMIF)
             If sLine.Trim.ToUpper.StartsWith("COORDSYS") Then
                 txtMidMifHeader.Text = sLine.Trim

@@ -112,7 +112,7 @@ Partial Public Class viewSettings
         ' A missing Resources folder is not an error. The list keeps only the built-in entries.
         If Not Directory.Exists(sResFolder) Then Exit Sub
 
-        Dim sFiles() As String = Directory.GetFiles(sResFolder, "*.dat")
+        Dim sFiles() As String = GetFilesAnyCase(sResFolder, "*.dat")
 
         'assumes the from and to names are the same - OK for now
         For Each f As String In sFiles
@@ -136,7 +136,7 @@ Partial Public Class viewSettings
         ' still shown.
         If Not Directory.Exists(sResFolder) Then Exit Sub
 
-        Dim sFiles() As String = Directory.GetFiles(sResFolder, "*.prj")
+        Dim sFiles() As String = GetFilesAnyCase(sResFolder, "*.prj")
 
         'assumes the from and to names are the same - OK for now
         For Each f As String In sFiles
@@ -157,7 +157,7 @@ Partial Public Class viewSettings
 
         If Not Directory.Exists(sResFolder) Then Exit Sub
 
-        Dim sFiles() As String = Directory.GetFiles(sResFolder, "*.mif")
+        Dim sFiles() As String = GetFilesAnyCase(sResFolder, "*.mif")
 
         'assumes the from and to names are the same - OK for now
         For Each f As String In sFiles

@@ -108,4 +108,23 @@ Public Class ExternalDataTests
         Assert.Contains("n:2", sReport)
     End Sub
 
+    <Fact>
+    Public Sub M10_TheGISViewsFilterWithAListOfValuesLoadsEachValueFromPostGIS()
+        MakeSources()
+        pelritoUtils.SetConfigSetting("GISFILTER", "roadname=Main St,Side Rd")
+        Dim sView As String = pelritoUtils.GetTempFolder() & "/GISView.TXT"
+        File.WriteAllLines(sView, {"Gully"})
+        Dim sLoaded As String = ""
+        ' A query's error box would wait for a click: it is closed as it shows.
+        Dim tmr As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler tmr.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Using q As New ExternalQuery
+            AddHandler q.eLoadQueryResults, Sub(sJFL) sLoaded = File.ReadAllText(sJFL)
+            q.FullExternalQueryRefresh(sView)
+        End Using
+        tmr.Dispose()
+        Assert.Contains("_FOID:""G1""", sLoaded)
+        Assert.Contains("_FOID:""G2""", sLoaded)
+    End Sub
+
 End Class

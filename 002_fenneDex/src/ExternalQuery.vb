@@ -684,7 +684,7 @@ Public Class ExternalQuery
         sCriteria = " =" & pelritoUtils.sqlTextDelim(sFilterValue)
 
         If sFilterValue.Contains(",") Then
-            sCriteria = " IN (""" & sFilterValue.Replace(",", """,""") & """)"
+            sCriteria = " IN (" & String.Join(",", sFilterValue.Split(","c).Select(AddressOf pelritoUtils.sqlTextDelim)) & ")"
         End If
 
         If sFilterValue.Contains("%") Then

@@ -214,6 +214,22 @@ Public Class SyncTests
     End Sub
 
     <Fact>
+    Public Sub Y5_TheServerDownloadHoldsTheJobsShapefileAndMapInfoExports()
+        Dim view As viewDeskTopSync = ShowSync("SERVERMODE=1")
+        pelritoUtils.SetConfigSetting("IISROOT", _sRoot & "/iis")
+        For Each sFormat As String In {"3", "4"}
+            pelritoUtils.SetConfigSetting("AUTOEXPORT", sFormat)
+            WriteJob(_sData & "/Inbox/bob/Job" & sFormat & ".JFL", "bob", Feature("S" & sFormat, "10/12/2026 09:00:00"))
+            File.WriteAllText(_sData & "/Inbox/bob/Job" & sFormat & ".exporeq", "")
+            view.TimerAutoMate_Tick(Nothing, Nothing)
+        Next
+        ' Each download holds its job and what its export wrote, named after the class.
+        Dim lstCopies As List(Of String) = Directory.GetDirectories(_sRoot & "/iis").Select(Function(d) String.Join(",", Directory.GetFiles(d).Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))).OrderBy(Function(s) s).ToList()
+        Assert.Equal({"Job3.JFL,Sign.cpg,Sign.dbf,Sign.shp,Sign.shx", "Job4.JFL,Sign.MID,Sign.MIF"}, lstCopies)
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub Y6_ReceivedJobsLoadOldestFirstAsReceivedOrFinished()
         Dim view As viewDeskTopSync = ShowSync("MAINTAINDB=1", "JOBBASEDIMAGES=1", "AUTOEXPORT=1")
         Dim sInbox As String = _sData & "/Inbox/bob"

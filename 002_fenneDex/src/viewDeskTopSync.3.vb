@@ -78,6 +78,9 @@ Partial Public Class viewDeskTopSync
                 Me.ValidateJFLPriorToExport(sJFL)
 
                 Dim bWasConverted As Boolean = False
+                ' The export folder's files with their times, so that the server download takes
+                ' what this export writes (SHP and MID/MIF files are named after the classes).
+                Dim lstBefore As List(Of String) = ExportFolderFiles()
                 '   there is a valid JFL convert logic
                 Select Case iExportType
                     Case 1
@@ -107,7 +110,7 @@ Partial Public Class viewDeskTopSync
                         ' This needs the .exported file, so it must follow the copy above.
                         oKDB.MarkAllExportedFeaturesAsExported(sExportedFileName)
                     End If
-                    Dim sDownLoadKey As String = CopyFilesToServerDownload(Path.GetFileNameWithoutExtension(sJFL), sExportedFileName)
+                    Dim sDownLoadKey As String = CopyFilesToServerDownload(Path.GetFileNameWithoutExtension(sJFL), sExportedFileName, lstBefore)
                     SendAdminEmailNotificationOfConversion(Path.GetFileNameWithoutExtension(sJFL), sExportedFileName, sDownLoadKey)
                     ' The request is cleared only after a successful conversion. A failed
                     ' conversion is retried on every pass.

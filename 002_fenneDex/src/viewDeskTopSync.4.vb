@@ -181,19 +181,26 @@ Partial Public Class viewDeskTopSync
         kmtUtils.SendTrackerEmail(sAdmin, "K-Portal Notification", sBody)
     End Sub
 
-    ' In IIS mode (SERVERMODE) the job's exports and the job are copied to IISROOT\<key>, and the
-    ' key is returned; otherwise "".
-    Private Function CopyFilesToServerDownload(sJobName As String, sExportedFile As String) As String
+    ' In IIS mode (SERVERMODE) the job and its exports (the export folder's files that are not in
+    ' lstBefore, its files before the export) are copied to IISROOT\<key>, and the key is
+    ' returned; otherwise "".
+    Private Function CopyFilesToServerDownload(sJobName As String, sExportedFile As String, lstBefore As List(Of String)) As String
         Dim sRoot As String = kmtUtils.GetConfigSetting("IISROOT")
         If kmtUtils.GetConfigSetting("SERVERMODE") <> "1" Or sRoot = "" Then Return ""
         Dim sKey As String = Guid.NewGuid.ToString("N")
         Dim sTarget As String = sRoot & "\" & sKey
         Directory.CreateDirectory(sTarget)
         kmtUtils.CopyFile(sExportedFile, sTarget & "\" & sJobName & ".JFL")
-        For Each sFile As String In Directory.GetFiles(ExportHelper.GetExportFolder(), sJobName & "*")
+        For Each sFile As String In ExportFolderFiles().Except(lstBefore)
+            sFile = sFile.Split("|"c)(0)
             kmtUtils.CopyFile(sFile, sTarget & "\" & Path.GetFileName(sFile))
         Next
         Return sKey
+    End Function
+
+    ' Each file of the export folder as <path>|<last write time>.
+    Private Function ExportFolderFiles() As List(Of String)
+        Return Directory.GetFiles(ExportHelper.GetExportFolder()).Select(Function(s) s & "|" & File.GetLastWriteTime(s).Ticks).ToList()
     End Function
 
     ' A watchdog may watch this file: deleting it shows the program is still at work.

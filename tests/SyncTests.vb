@@ -230,6 +230,25 @@ Public Class SyncTests
     End Sub
 
     <Fact>
+    Public Sub E2_ACommittedAutoPublishClassIsPublishedToTheCloud()
+        Dim view As viewDeskTopSync = ShowSync("MAINTAINDB=1", "COMPANY=acme")
+        Using cn As New SQLiteConnection("Data Source=" & _sData & "/Poles.sqlite")
+            cn.Open()
+            Call New SQLiteCommand("CREATE TABLE poles(foid TEXT, geom TEXT, Height TEXT)", cn).ExecuteNonQuery()
+        End Using
+        Call New DesktopExternalDataSource().SaveConnectionDetails("AutoPole", "SQLITE", "<DESKTOPDATA>\Poles.sqlite", "poles", "foid", "geom", "", "", True, False, "", False)
+        WriteJob(_sData & "/Inbox/bob/JobP.JFL", "bob", "{_CLASS:""AutoPole"",_FOID:""P1"",_GEOM:""POINT(5 5)"",Height:""9"",_EDITTED:""10/12/2026 09:00:00""},")
+        File.WriteAllText(_sData & "/Inbox/bob/JobP.inxreq", "")
+        Dim sZip As String = _sServers & "/Cloud/public/AutoPole-Package.ZIP"
+        File.Delete(sZip)
+        view.TimerAutoMate_Tick(Nothing, Nothing)
+        Using z As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(sZip)
+            Assert.Contains("ACME-AutoPole.shp", z.EntryFileNames.Select(Function(s) Path.GetFileName(s)))
+        End Using
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub Y6_ReceivedJobsLoadOldestFirstAsReceivedOrFinished()
         Dim view As viewDeskTopSync = ShowSync("MAINTAINDB=1", "JOBBASEDIMAGES=1", "AUTOEXPORT=1")
         Dim sInbox As String = _sData & "/Inbox/bob"

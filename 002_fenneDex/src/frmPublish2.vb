@@ -101,13 +101,15 @@ Public Class frmPublish2
     End Sub
 
     Private Sub btnProcess_Click(sender As Object, e As EventArgs) Handles btnProcess.Click
+        PublishJob(kmtUtils.GetConfigSetting("CURRENTJOB"))
+    End Sub
 
-
+    ' The checked features of the job sJFLfilename, each as a zipped shapefile package to /public/.
+    Friend Sub PublishJob(sJFLfilename As String)
         AddProgressMsg("*")
 
         '++ GPLv03 2019-20
         AddProgressMsg("Exporting..")
-        Dim sJFLfilename As String = kmtUtils.GetConfigSetting("CURRENTJOB")
         Dim sExportFolder = kmtUtils.GetMyDaldarixDesktopDataFolder & "\OutboxStagingArea\DataPackages"
         IO.Directory.CreateDirectory(sExportFolder)
         ' Empties the staging folder so files from an earlier run are not packed or sent again.

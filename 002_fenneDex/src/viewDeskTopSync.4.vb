@@ -78,12 +78,24 @@ Partial Public Class viewDeskTopSync
     Private Sub CommitToExternalSources()
         Dim oSources As New DesktopExternalDataSource
         AddHandler oSources.eProgress, AddressOf FTPProgrss
+        AddHandler oSources.eAutoPublishMe, Sub(sClass) If Not _sListOfFeatureNeedingPublishing.Contains(sClass) Then _sListOfFeatureNeedingPublishing.Add(sClass)
         Dim iCommitted As Integer = oSources.CommitAll()
         If iCommitted > 0 Then
             AddProgress(CStr(iCommitted) & " Feature(s) committed to external sources")
             lnkViewQA.Visible = True
             lnkViewQA.ForeColor = If(oSources.AnyErrors(), Color.Yellow, Color.White)
         End If
+        ' Each auto-publish class goes, with all its K-DB features, the way the Publish dialog sends a class.
+        For Each sClass As String In _sListOfFeatureNeedingPublishing
+            AddProgress("Publishing " & sClass)
+            Dim sJFL As String = kmtUtils.GetTempFolder() & "\AutoPublish.JFL"
+            Call New kmtDBaccess("").RebuildJFLfromDB(sJFL, sClass, DateSerial(1970, 1, 1), DateSerial(1970, 1, 1), "", "", False)
+            Using f As New frmPublish2
+                f.chkedFeatures.Items.Add(sClass, True)
+                f.PublishJob(sJFL)
+            End Using
+        Next
+        _sListOfFeatureNeedingPublishing.Clear()
     End Sub
 
     ' Hands the GPS sessions (SSF) waiting in the PostPro folder to the post-processing server's

@@ -271,6 +271,7 @@ Partial Class frmAssign
         'lnkProcess
         '
         Me.lnkProcess.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lnkProcess.AutoSize = True
         Me.lnkProcess.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lnkProcess.LinkColor = System.Drawing.Color.White
         Me.lnkProcess.Location = New System.Drawing.Point(321, 149)

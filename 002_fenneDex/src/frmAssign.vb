@@ -437,9 +437,9 @@ Public Class frmAssign
                 Dim user As kmtDBaccess.clsUser = db2.GetUserDetails(sUser)
                 If Not user Is Nothing Then
                     sAssignment = sUser & ", you have been assigned a job '" & sJobID & "'. Please use your device to retrieve and continue."
-                    ' At most one carriage return means at most one feature record, so its fields
-                    ' are listed in the email.
-                    If kmtUtils.getCharCount(sJobFeatures, Chr(13)) <= 1 Then
+                    ' At most one line feed (each record ends with one) means at most one feature
+                    ' record, so its fields are listed in the email.
+                    If kmtUtils.getCharCount(sJobFeatures, vbLf) <= 1 Then
                         sAssignment &= GenSingleRecordDetails(sJobFeatures)
                     End If
                     If Not user.sEmail = "" Then

@@ -280,12 +280,15 @@ Partial Public Class frmUtils
 
 
         For Each sGeoLogFile As String In sGeoLogFiles
+            ' A K-Mobile track log travels with the JFL of its points under the same name.
             Dim sNewName As String = Path.GetFileNameWithoutExtension(sGeoLogFile).Replace(" ", "_")
             If sRatingsReflect <> "" Then
                 sJFL = sRatingsReflect & "\" & sNewName & ".JFL"
+                mkNewAlignmentFromJFL(Path.ChangeExtension(sGeoLogFile, ".JFL"), sJFL, "ReflectRating")
             End If
             If sRatingsCats <> "" Then
                 sJFL = sRatingsCats & "\" & sNewName & ".JFL"
+                mkNewAlignmentFromJFL(Path.ChangeExtension(sGeoLogFile, ".JFL"), sJFL, "CatsEyeRating")
             End If
         Next
         MessageBox.Show("done!")

@@ -38,8 +38,11 @@ Partial Class MapReview
         For Each lnk As LinkLabel In {lnkHMD, lnkMXProcess, lnkHoleRotate, lnkVideoPlayer, lnkAddVideo}
             lnk.Visible = bTelbera
         Next
-        panelTelbera.Location = New Point(0, lnkConvert.Bottom + 10)
+        ' The customer's three links go below Save to DB, and the zoom picture below them.
+        panelTelbera.Location = New Point(0, lnkSaveToQueue.Bottom)
+        panelTelbera.Height = lnkRateReflect.Bottom + 4
         panelTelbera.Visible = bTelbera
+        If bTelbera Then picZoom.Top = panelTelbera.Bottom
         TimerClipboardMonitor.Start()
     End Sub
 
@@ -382,8 +385,9 @@ Partial Class MapReview
         picMap.Invalidate()
     End Sub
 
+    ' The customer (TELBERA) publishes its survey folders and route videos (frmPublish).
     Private Sub lnkPublish_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkPublish.LinkClicked
-        ShowTool(Of frmPublish2)(Nothing)
+        If kmtUtils.GetConfigSetting("COMPANY").ToUpper.StartsWith("TELBERA") Then ShowTool(Of frmPublish)(Nothing) Else ShowTool(Of frmPublish2)(Nothing)
     End Sub
 
     ' myInit lists the projects of the folder that the form's Load reads, so it follows Show.

@@ -57,6 +57,15 @@ Public Class MapToolsTests
         tmr.Start()
     End Sub
 
+    ' Each prompt and message box is answered with OK (a prompt keeps its default) while act runs.
+    Private Sub WithOK(act As Action)
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub() Application.OpenForms.Cast(Of Form).SelectMany(Function(f) f.Controls.OfType(Of Button)).Where(Function(b) b.Text = "OK").ToList.ForEach(Sub(b) b.PerformClick())
+        tmr.Start()
+        act()
+        tmr.Stop()
+    End Sub
+
     <Fact>
     Public Sub M8_AssignWritesAJobForEachUserWithTheFeaturesInTheDrawnArea()
         Dim sRoot As String = NewDataRoot()
@@ -88,6 +97,24 @@ Public Class MapToolsTests
         ' Closing leaves assign mode: the whole job is back and a click selects again.
         Assert.Equal(4, view._myMap.lstFeatures.Count)
         Assert.False(view.ToolClick(10, 10))
+        CloseAllForms()
+    End Sub
+
+    <Fact>
+    Public Sub M8_TheAssignMailListsNoRecordsValuesForAJobOfSeveralFeatures()
+        Dim sRoot As String = NewDataRoot()
+        Dim sMailbox As String = UseTestServers() & "/Mailbox"
+        pelritoUtils.SetConfigSetting("SENDASSIGNMENTEMAIL", "1")
+        Dim sTo As String = Guid.NewGuid.ToString("N") & "@example.org"
+        Call New pelritoDBaccess("").UpdateUserDetails("", "bob", sTo, "", True)
+        ShowJob(WriteJob(sRoot, "Job1", SIGN, KERB, PATCH)).btnAssign.PerformClick()
+        Dim f As frmAssign = OpenForm(Of frmAssign)()
+        f.lnkRecipients.Text = "bob"
+        WhenShown(Function(x) TypeOf x Is frmMsgBox, Sub(x) CType(x, frmMsgBox).btn1.PerformClick())
+        f.btnGo.PerformClick()
+        Dim sMail As String = Directory.GetFiles(sMailbox).Select(Function(s) File.ReadAllText(s)).Single(Function(s) s.Contains(sTo))
+        Assert.Contains("assigned a job", sMail)
+        Assert.DoesNotContain("SignType", sMail)
         CloseAllForms()
     End Sub
 
@@ -279,6 +306,23 @@ Public Class MapToolsTests
     End Sub
 
     <Fact>
+    Public Sub M22_TheCustomersPublishSendsTheStagedVideosToTheCloud()
+        NewDataRoot()
+        Dim sCloud As String = UseTestServers() & "/Cloud/public/videos/"
+        pelritoUtils.SetConfigSetting("COMPANY", "TELBERA Roads")
+        Dim sStaging As String = pelritoUtils.GetMyDaldarixDesktopDataFolder().Replace("\", "/") & "/OutboxStagingArea/"
+        Dim sVideo As String = "Route" & Guid.NewGuid.ToString("N") & ".MP4"
+        Directory.CreateDirectory(sStaging)
+        File.WriteAllText(sStaging & sVideo, "video")
+        ClickOn(ShowMain().viewMap.lnkPublish)
+        Dim f As frmPublish = OpenForm(Of frmPublish)()
+        f.chkPublishVideos.Checked = True
+        f.btnProcess.PerformClick()
+        Assert.Equal("video", File.ReadAllText(sCloud & sVideo))
+        CloseAllForms()
+    End Sub
+
+    <Fact>
     Public Sub M23_MXProcessingLoadsTheProcessedProjectsAsAJob()
         Dim sRoot As String = NewDataRoot()
         pelritoUtils.SetConfigSetting("KELLYROOTPROCESSED", sRoot & "/processed")
@@ -331,6 +375,24 @@ Public Class MapToolsTests
         Assert.Single(Application.OpenForms.OfType(Of frmUtils))
         ClickOn(view.lnkMoreMapUtils)
         Assert.False(view.Button1.Visible)
+        CloseAllForms()
+    End Sub
+
+    <Fact>
+    Public Sub M25_GenAlignFromGeoMakesEachAlignmentFromTheJFLBesideTheLog()
+        Dim sRoot As String = NewDataRoot()
+        pelritoUtils.SetConfigSetting("COMPANY", "TELBERA Roads")
+        Dim sData As String = pelritoUtils.GetMyDaldarixDesktopDataFolder().Replace("\", "/")
+        Directory.CreateDirectory(sData & "/inbox")
+        File.WriteAllText(sData & "/inbox/M7 North.LOG", "10:00:01,53.1,-6.1")
+        File.WriteAllLines(sData & "/inbox/M7 North.JFL", {SIGN, SIGN.Replace("300100.000", "300250.000")})
+        Dim view As MapReview = ShowJob(WriteJob(sRoot, "Job1", KERB))
+        WithOK(Sub() ClickOn(view.LinkLabel2))
+        For Each sRating As String In {"Reflect", "CatsEye"}
+            Dim sLines() As String = File.ReadAllLines(sData & "/NRA-" & sRating & "/M7_North.JFL")
+            Assert.Equal({sRating & "Rating", sRating & "Rating"}, sLines.Select(Function(s) pelritoUtils.ExtractJSONfield("_CLASS", s)))
+            Assert.StartsWith("LINESTRING(300100.000 250100.000,", pelritoUtils.ExtractJSONfield("_GEOM", sLines(0)))
+        Next
         CloseAllForms()
     End Sub
 

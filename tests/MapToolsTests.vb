@@ -311,7 +311,7 @@ Public Class MapToolsTests
         Dim sCloud As String = UseTestServers() & "/Cloud/public/videos/"
         pelritoUtils.SetConfigSetting("COMPANY", "TELBERA Roads")
         Dim sStaging As String = pelritoUtils.GetMyDaldarixDesktopDataFolder().Replace("\", "/") & "/OutboxStagingArea/"
-        Dim sVideo As String = "Route" & Guid.NewGuid.ToString("N") & ".MP4"
+        Dim sVideo As String = "Route" & Guid.NewGuid.ToString("N") & ".mp4"
         Directory.CreateDirectory(sStaging)
         File.WriteAllText(sStaging & sVideo, "video")
         ClickOn(ShowMain().viewMap.lnkPublish)

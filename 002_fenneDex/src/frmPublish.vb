@@ -254,9 +254,9 @@ Public Class frmPublish
             nFiles = 0
             kFTP.ReadConfigFromSettings()
             If Not kFTP.connect(True) Then Return False
-            ' Only top-level MP4s are sent. GenerateVideoFromFolder writes each route's video as
+            ' Only top-level MP4s (any case) are sent. GenerateVideoFromFolder writes each route's video as
             ' <route folder>.MP4, which lands here.
-            aFiles = System.IO.Directory.GetFiles(sOutboxVideos, "*.MP4")
+            aFiles = GetFilesAnyCase(sOutboxVideos, "*.MP4")
             ' Upload stops at the first failure. Files sent before it stay on the site.
             For Each _file In aFiles
                 If Not kFTP.SendToFTP(_file, "/public/videos/" & System.IO.Path.GetFileName(_file), True) Then

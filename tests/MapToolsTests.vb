@@ -363,6 +363,45 @@ Public Class MapToolsTests
         CloseAllForms()
     End Sub
 
+    ' Rate Cats Eyes opens on the lane's first photo by name and plays in name order, so a 100 m
+    ' section spans the photos captured along it.
+    <Fact>
+    Public Sub M23_RateCatsEyesShowsTheLanesPhotosInNameOrder()
+        Dim sRoot As String = NewDataRoot()
+        pelritoUtils.SetConfigSetting("KELLYROOTRAW", sRoot & "/raw")
+        pelritoUtils.SetConfigSetting("KELLYROOTPROCESSED", sRoot & "/processed")
+        Directory.CreateDirectory(sRoot & "/raw/Proj1/A1/CatsEye/MainLine/EB Centre")
+        Dim sLane As String = sRoot & "/processed/Proj1/A1/CatsEye/MainLine/EB Centre"
+        Directory.CreateDirectory(sLane)
+        File.WriteAllLines(sLane & "/CatsEyeRating.JFL", Enumerable.Range(1, 12).Select(Function(i) "{_CLASS:""CatsEyeRating"",_GEOM:""POINT(" & (300000 + 40 * i) & " 250000)"",Image:""CE_" & i.ToString("0000") & ".JPG""},"))
+        For Each i As Integer In {7, 2, 11, 4, 1, 9, 12, 3, 6, 10, 5, 8}
+            Using bmp As New Bitmap(8, 8)
+                bmp.Save(sLane & "/CE_" & i.ToString("0000") & ".JPG", Imaging.ImageFormat.Jpeg)
+            End Using
+        Next
+        ClickOn(ShowJob(WriteJob(sRoot, "Job1", KERB)).lnkMXProcess)
+        Dim f As frmKellysv2 = OpenForm(Of frmKellysv2)()
+        f.cboProjects.Text = "Proj1"
+        ClickOn(f.lblProcessing)
+        f.gridCatsEye.CurrentCell = f.gridCatsEye.Rows(0).Cells(0)
+        Dim sFirst As String = "", sSection As String = ""
+        WhenShown(Function(x) TypeOf x Is frmRate, Sub(x)
+                                                       Dim r As frmRate = x
+                                                       sFirst = r.lblCount.Text & " " & r.lblPhoto.Text
+                                                       r.chkSections.Checked = True
+                                                       r.btnPlay.PerformClick()
+                                                       Do While Not r.panelRateNow.Visible AndAlso r.lblCount.Text <> "12/12"
+                                                           Application.DoEvents()
+                                                       Loop
+                                                       sSection = r.lblRateNow.Text & " at " & r.lblPhoto.Text
+                                                       r.Close()
+                                                   End Sub)
+        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.contextCatsPopup, {New ToolStripItemClickedEventArgs(f.mnuRateEyes)})
+        Assert.Equal("1/12 CE_0001.JPG", sFirst)
+        Assert.Equal("Rate Images 0 to 4 Now at CE_0005.JPG", sSection)
+        CloseAllForms()
+    End Sub
+
     <Fact>
     Public Sub M24_HoleRotateReadsTheOrientationOfABigEndianExif()
         Dim sPhoto As String = NewDataRoot() & "/MM.JPG"
@@ -430,12 +469,15 @@ Public Class MapToolsTests
         Directory.CreateDirectory(sData & "/inbox")
         File.WriteAllText(sData & "/inbox/M7 North.LOG", "10:00:01,53.1,-6.1")
         File.WriteAllLines(sData & "/inbox/M7 North.JFL", {SIGN, SIGN.Replace("300100.000", "300250.000")})
+        ' A LOG without its JFL has no points: it is passed over.
+        File.WriteAllText(sData & "/inbox/A1 South.LOG", "10:00:01,53.1,-6.1")
         Dim view As MapReview = ShowJob(WriteJob(sRoot, "Job1", KERB))
         WithOK(Sub() ClickOn(view.LinkLabel2))
         For Each sRating As String In {"Reflect", "CatsEye"}
             Dim sLines() As String = File.ReadAllLines(sData & "/NRA-" & sRating & "/M7_North.JFL")
             Assert.Equal({sRating & "Rating", sRating & "Rating"}, sLines.Select(Function(s) pelritoUtils.ExtractJSONfield("_CLASS", s)))
             Assert.StartsWith("LINESTRING(300100.000 250100.000,", pelritoUtils.ExtractJSONfield("_GEOM", sLines(0)))
+            Assert.False(File.Exists(sData & "/NRA-" & sRating & "/A1_South.JFL"))
         Next
         CloseAllForms()
     End Sub

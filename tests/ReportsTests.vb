@@ -40,6 +40,10 @@ Public Class ReportsTests
         v.txtFilter.Text = "sign"
         Assert.Equal({"S1", "S2"}, r.gridReport.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Visible).Select(Function(x) x.Cells(0).Value.ToString).ToArray)
         Assert.Equal(2, v.myDrillDown.gridReport.Rows.GetRowCount(DataGridViewElementStates.Visible))
+        ' A drill-down opened under the filter shows the matching rows only.
+        v.txtFilter.Text = "s2"
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(r.gridReport, {New DataGridViewCellEventArgs(0, 10)})
+        Assert.Equal({"S2"}, v.myDrillDown.gridReport.Rows.Cast(Of DataGridViewRow).Where(Function(x) x.Visible).Select(Function(x) x.Cells(0).Value.ToString).ToArray)
         v.txtFilter.Text = ""
         Assert.Equal(11, r.gridReport.Rows.GetRowCount(DataGridViewElementStates.Visible))
     End Sub

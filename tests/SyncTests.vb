@@ -213,7 +213,8 @@ Public Class SyncTests
         CloseAllForms()
     End Sub
 
-    ' Files from other programs have lower-case extensions: each set is found and moved whole.
+    ' Files from other programs have lower-case or upper-case extensions: each set is found, read
+    ' and moved whole.
     <Fact>
     Public Sub Y5_LowerCaseShapefileAndMapInfoSetsAreConvertedOnceAndLeaveTheOutbox()
         Dim view As viewDeskTopSync = ShowSync()
@@ -221,12 +222,17 @@ Public Class SyncTests
         Directory.CreateDirectory(sOutbox & "/Road1")
         Dim pt As New NetTopologySuite.Geometries.Point(5, 6)
         NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures({New NetTopologySuite.Features.Feature(pt, New NetTopologySuite.Features.AttributesTable From {{"Kind", "Valve"}})}, sOutbox & "/Road1/pipes.shp", Nothing, Nothing)
+        Directory.CreateDirectory(sOutbox & "/Road2")
+        For Each sFile As String In Directory.GetFiles(sOutbox & "/Road1")
+            File.Copy(sFile, sOutbox & "/Road2/" & Path.GetFileName(sFile).ToUpper)
+        Next
         File.WriteAllLines(sOutbox & "/parks.mif", {"Version 300", "Delimiter "",""", "Columns 1", "  Name Char(10)", "Data", "Point 1 2"})
         File.WriteAllLines(sOutbox & "/parks.mid", {"""Oak"""})
 
         view.TimerAutoMate_Tick(Nothing, Nothing)
-        Assert.Contains("2 File(s) Converted in bob's Outbox", view.textProgress.Text)
+        Assert.Contains("3 File(s) Converted in bob's Outbox", view.textProgress.Text)
         Assert.Contains("Valve", File.ReadAllText(sOutbox & "/Road1.JFL"))
+        Assert.Contains("PIPES", File.ReadAllText(sOutbox & "/Road2.JFL"))
         Assert.Contains("Oak", File.ReadAllText(Directory.GetFiles(sOutbox, "parks_*.JFL").Single()))
         Assert.Equal({"parks.mid", "parks.mif"}, Directory.GetFiles(_sData & "/Recycle/bob").Select(Function(s) Path.GetFileName(s)).OrderBy(Function(s) s))
         Assert.Equal(3, Directory.GetFiles(_sData & "/Recycle/bob/Road1").Length)

@@ -18,8 +18,10 @@ Public Class JFLtoSHP
             Dim sClassField As String = GetConfigSetting("SHPFEATUREFIELD")
             Dim sFOIDField As String = GetConfigSetting("IMPORTCSVFOIDFIELD")
             Dim iRecord As Integer = 0
-            Using sw As StreamWriter = JFLtoASCII.OpenJFL(sJFL, sUser)
-                For Each f As NetTopologySuite.Features.Feature In Shapefile.ReadAllFeatures(sSHP)
+            ' The library opens the companions by lower-case extensions, so the DBF is read as found.
+            Dim sDBF As String = GetFilesAnyCase(Path.GetDirectoryName(sSHP), Path.GetFileNameWithoutExtension(sSHP) & ".dbf").First
+            Using sw As StreamWriter = JFLtoASCII.OpenJFL(sJFL, sUser), shp As Stream = File.OpenRead(sSHP), dbf As Stream = File.OpenRead(sDBF)
+                For Each f As NetTopologySuite.Features.Feature In Shapefile.ReadAllFeatures(shp, dbf)
                     iRecord += 1
                     Dim sClass As String = Path.GetFileNameWithoutExtension(sSHP.Replace("\"c, "/"c))
                     Dim sFOID As String = iRecord.ToString

@@ -44,7 +44,7 @@ Public Class frmRate
         _sMXJPGsFolder = _sMXJPGsFolder.Replace(" Centre", "")
         _sMXJPGsFolder = _sMXJPGsFolder.Replace(" Edge", "")
         _sMXJPGsFolder = _sMXJPGsFolder.Replace(" Median", "")
-        _sJPGSFiles = Directory.GetFiles(sFolder, "*.JPG")
+        _sJPGSFiles = Directory.GetFiles(sFolder, "*.JPG").OrderBy(Function(s) s, StringComparer.OrdinalIgnoreCase).ToArray()
         kmtUtils.logtofile("MX Folder " & _sMXJPGsFolder)
         _iCount = _sJPGSFiles.Length
         Dim iCount As Integer = _iCount
@@ -55,8 +55,8 @@ Public Class frmRate
         Dim sJFL As String = sFolder & "\CatsEyeRating.JFL"
         _sCatsEyeJFLLines = File.ReadAllLines(sJFL)
         If Directory.Exists(_sMXJPGsFolder) Then
-            Dim sJFLS() As String = Directory.GetFiles(_sMXJPGsFolder, "*.JFL")
-            ' Each read replaces the previous lines, so only the last .JFL file listed is used.
+            Dim sJFLS() As String = Directory.GetFiles(_sMXJPGsFolder, "*.JFL").OrderBy(Function(s) s, StringComparer.OrdinalIgnoreCase).ToArray()
+            ' Each read replaces the previous lines, so only the last .JFL file by name is used.
             For Each sMXJFL As String In sJFLS
                 _sMXJFLLines = File.ReadAllLines(sMXJFL)
             Next

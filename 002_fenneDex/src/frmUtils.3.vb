@@ -280,7 +280,9 @@ Partial Public Class frmUtils
 
 
         For Each sGeoLogFile As String In sGeoLogFiles
-            ' A K-Mobile track log travels with the JFL of its points under the same name.
+            ' A K-Mobile track log travels with the JFL of its points under the same name; a LOG
+            ' without it has no points to align.
+            If Not File.Exists(Path.ChangeExtension(sGeoLogFile, ".JFL")) Then Continue For
             Dim sNewName As String = Path.GetFileNameWithoutExtension(sGeoLogFile).Replace(" ", "_")
             If sRatingsReflect <> "" Then
                 sJFL = sRatingsReflect & "\" & sNewName & ".JFL"

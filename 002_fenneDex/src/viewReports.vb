@@ -85,6 +85,7 @@ Public Class viewReports
         ' literal.
         myDrillDown.InitDetailReport("DrillDown on " & sGridTitle & " for " & sValue,
                                      sValue, 4, "internal", "Select * from tblfeatures WHERE class='" & Replace(sValue, "'", "''") & "'", 103)
+        myDrillDown.Filter(txtFilter.Text)
         myDrillDown.Left = FindReportRightEdge() + 5
         myDrillDown.Top = 30
         ' Fills the remaining width less a 20-pixel margin, e.g. 870 - 615 - 20 = 235.

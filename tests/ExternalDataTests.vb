@@ -92,6 +92,12 @@ Public Class ExternalDataTests
         Assert.Equal(2, ds.PerformQuery("Lights", New List(Of String), sJFL))
         ' Committed features are marked exported, so a second commit has nothing to send.
         Assert.Equal(0, ds.CommitAll())
+        ' A feature the source cannot take stays unexported, so the next commit sends it again.
+        File.WriteAllLines(sJob, {"{Name:""Job1"",User:""ann""},",
+            "{_CLASS:""Sign"",_FOID:""S8"",_GEOM:""POINT(9 9)"",_EDITTED:""" & sNow & """,Colour:""Red""},"})
+        Assert.Equal(1, New pelritoDBaccess("").InsertJFLintoDB(sJob, "ann"))
+        Assert.Equal(1, ds.CommitAll())
+        Assert.Equal(1, ds.CommitAll())
     End Sub
 
     <Fact>

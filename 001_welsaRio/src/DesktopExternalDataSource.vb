@@ -125,6 +125,7 @@ Public Class DesktopExternalDataSource
         End If
         If myDB.CreateNewRow(myExternalDB.sSourceTable, myExternalDB.sSourceFOID, sFOID, myExternalDB.sSourceINSERT) = False Then
             AddLogEntry("Errors Proceesing FOID:" & sFOID & ":Unable To Create Row")
+            myDB.KeepConnect(False)
             Return False
         End If
         If myExternalDB.sSourceGeometry <> "" Then
@@ -255,6 +256,7 @@ Public Class DesktopExternalDataSource
         Dim myDB As New pelritoDBaccess(myExternalDB.sSourceFile)
         Dim sWord As String = pelritoUtils.GetTempFolder() & "\WordExport.JFL"
         Dim srData As New System.IO.StreamReader(sJFL)
+        Try
         Do
             Dim sLine As String = srData.ReadLine
             If sLine Is Nothing Then
@@ -288,7 +290,9 @@ Public Class DesktopExternalDataSource
                 End If
             End If
         Loop
-        srData.Close()
+        Finally
+            srData.Close()
+        End Try
     End Function
 
     Private Function MoveJPGToNewLocation(myDB As pelritoDBaccess, sJPG As String) As Boolean
@@ -495,17 +499,20 @@ Public Class DesktopExternalDataSource
                 _myExportHelper.ReadJPGOptions(IO.Path.GetDirectoryName(myExternalDB.sSourceFile))
                 RaiseEvent eProgress("Committing " & myExternalDB.sClass)
                 AddLogEntry("COMMITING:" & iRebuild & " " & myExternalDB.sClass & " updates")
+                Dim bCommitted As Boolean = True
                 If myExternalDB.sSourceType = "ESRI" Then
                     CommitJFLSingleFeatureTypeToEsri(myExternalDB, sJFL)
                 ElseIf myExternalDB.sSourceType = "POSTGIS" Then
                     CommitJFLSingleFeatureTypeToPostGIS(myExternalDB, sJFL)
                 Else
-                    CommitJFLSingleFeatureType(myExternalDB, sJFL)
+                    bCommitted = CommitJFLSingleFeatureType(myExternalDB, sJFL)
                 End If
                 If myExternalDB.bAutoPublish Then
                     RaiseEvent eAutoPublishMe(myExternalDB.sClass)
                 End If
-                myDB.MarkAllExportedFeaturesAsExported(sJFL)
+                If bCommitted Then
+                    myDB.MarkAllExportedFeaturesAsExported(sJFL)
+                End If
             End If
         Next
         Return iNumCommit
@@ -647,7 +654,7 @@ Public Class DesktopExternalDataSource
     Private Function FixSingleCrossRef(sWrongRef As String) As String
         If sWrongRef.Length < 4 Then Return ""
         Dim sPrefix As String = pelritoUtils.getCSVField(0, sWrongRef, "0")
-        Dim sSuffix As String = sWrongRef.Substring(sWrongRef.Length - 6)
+        Dim sSuffix As String = sWrongRef.Substring(Math.Max(0, sWrongRef.Length - 6))
         If sPrefix = "" Or sSuffix = "" Then
             MsgBox("Realy Wrong")
             Return ""
@@ -709,7 +716,7 @@ Public Class DesktopExternalDataSource
                 sSQL = sSQL.Replace("<SUBTYPE>", sSubtype)
             End If
             If sFunc = "" Then
-                iCount = myDB.SimpleQuery(sSQL)
+                iCount += myDB.SimpleQuery(sSQL)
             ElseIf sFunc = "REPORT" Then
                 Dim sResults As String = SimpleQueryWithResults(myExternalDB.sClass, sSQL)
                 pelritoUtils.AppendToFile(sMulitSqlReport, sResults)
@@ -721,7 +728,7 @@ Public Class DesktopExternalDataSource
             ElseIf sFunc = "UNQAEDLIST" Then
                 For Each sSiteName As String In lUnqAEDlist
                     Dim sSQLsitename As String = sSQL.Replace("<UNQAEDLIST>", sqlTextDelim(sSiteName))
-                    iCount = myDB.SimpleQuery(sSQLsitename)
+                    iCount += myDB.SimpleQuery(sSQLsitename)
                 Next
             ElseIf sFunc = "ADDUID" Then
                 CreateNewIDs(myExternalDB.sClass, sSubtype)
@@ -934,7 +941,9 @@ Public Class DesktopExternalDataSource
     End Function
 
     Private Function FetchNextAssignment(clsQuery As welsaRioSourceQueries, sJFL As String) As Integer
+        If clsQuery Is Nothing Then Return 0
         Dim myDataSource As welsaRioSourceDefinition = LoadIndividualDataSource(clsQuery.sDataSource)
+        If myDataSource Is Nothing Then Return 0
         Dim myDB As New pelritoDBaccess(myDataSource.sSourceFile)
         Dim sSQL As String = clsQuery.sQuery
         Dim sGeom = "WKT"
@@ -987,12 +996,15 @@ Public Class DesktopExternalDataSource
                 sQuery = sQuery.Replace("||", Chr(9))
                 Dim lQueries() As String = sQuery.Split(Chr(9))
                 myDB.KeepConnect(True)
-                For Each sSingleQuery As String In lQueries
-                    If sSingleQuery <> "" Then
-                        sResults = myDB.Query(sSingleQuery)
-                    End If
-                Next
-                myDB.KeepConnect(False)
+                Try
+                    For Each sSingleQuery As String In lQueries
+                        If sSingleQuery <> "" Then
+                            sResults = myDB.Query(sSingleQuery)
+                        End If
+                    Next
+                Finally
+                    myDB.KeepConnect(False)
+                End Try
             Else
                 sResults = myDB.Query(sQuery)
             End If
@@ -1119,7 +1131,7 @@ Public Class DesktopExternalDataSource
             iRet = PerformESRIQuery(myExternalDB, sQuery, sJFL)
         End If
         Dim sComboField As String = pelritoUtils.GetDataSourceExtentedSetting(myExternalDB.sClass, "CALCULATIONFIELD")
-        If sComboField <> "" Then
+        If sComboField <> "" AndAlso sJFL <> "" Then
             InsertComboFieldIntoData(sJFL, sComboField)
         End If
         Return iRet
@@ -1267,6 +1279,7 @@ Public Class DesktopExternalDataSource
             sJSON &= "SOURCEGEOMETRY:""" & myExternal.sSourceGeometry & """," & Environment.NewLine
             sJSON &= "SOURCEHISTORY:""" & myExternal.sHistoryFields & """," & Environment.NewLine
             sJSON &= "SOURCEINSPECTION:""" & myExternal.sLatestInspectionDetails & """," & Environment.NewLine
+            sJSON &= "SOURCESSL:""" & IIf(myExternal.bSSL, "1", "0") & """," & Environment.NewLine
 
             sJSON &= "SOURCEAUTOPUBLISH:""" & IIf(myExternal.bAutoPublish, "1", "0") & """," & Environment.NewLine
             sJSON &= "SOURCEISAUTOQUERY:""" & IIf(myExternal.bIsAutoQuery, "1", "0") & """," & Environment.NewLine

@@ -136,6 +136,9 @@ Public Class DashboardTests
         Dim sData As String = pelritoUtils.GetMyDaldarixDesktopDataFolder()
         Assert.Contains("foid:L9", New pelritoDBaccess("").Query("SELECT foid FROM tblFeatures"))
         Assert.Equal("assets", File.ReadAllText(sData & "/DBs/Assets.sqlite"))
+        ' With the cloud out of reach, the download fails.
+        pelritoUtils.SetConfigSetting("FTPPORT", "1")
+        Assert.False(GetType(DashboardView).GetMethod("DownloadZips", f).Invoke(v, Nothing))
     End Sub
 
 End Class

@@ -460,8 +460,11 @@ Public Class DashboardView
         AddHandler kMAp.eProgressMessage, AddressOf KAssetUpdateProgress
         AddHandler kMAp.eErrorMessage, AddressOf KAssetUpdateProgress
         kMAp.ReadConfigFromSettings()
-        If Not kMAp.connect(True) Then Return True
-        If Not kMAp.RetrieveFromFTP("\public\DBs.zip", sFile, False) Then Return False
+        If Not kMAp.connect(True) Then Return False
+        If Not kMAp.RetrieveFromFTP("\public\DBs.zip", sFile, False) Then
+            kMAp.connect(False)
+            Return False
+        End If
         kMAp.connect(False)
         RemoveHandler kMAp.eProgressMessage, AddressOf KAssetUpdateProgress
         RemoveHandler kMAp.eErrorMessage, AddressOf KAssetUpdateProgress
@@ -471,7 +474,7 @@ Public Class DashboardView
     Private Function UnzipDownloadDBs() As Boolean
         Dim sZipFile As String = GetTempFolder() & "\DBs.zip"
         If Not IO.File.Exists(sZipFile) Then Return False
-        Dim zFolder As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile(sZipFile)
+        Using zFolder As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile(sZipFile)
         For Each oFile As Ionic.Zip.ZipEntry In zFolder.Entries
             ' Entries whose name contains K-DB, in any case, go to the data folder root. All other
             ' entries go into its DBs subfolder.
@@ -491,6 +494,7 @@ Public Class DashboardView
                 oFile.Extract(sPAth, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
             End If
         Next
+        End Using
         Return True
     End Function
 
@@ -510,7 +514,7 @@ Public Class DashboardView
     Private Function UnzipDownloadImages() As Boolean
         Dim sZipFile As String = GetTempFolder() & "\ImageLibrary.zip"
         If Not IO.File.Exists(sZipFile) Then Return False
-        Dim zFolder As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile(sZipFile)
+        Using zFolder As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile(sZipFile)
         Dim sImageFolder As String = GetMyDaldarixDesktopImageLibraryFolder()
         For Each oFile As Ionic.Zip.ZipEntry In zFolder.Entries
             If oFile.FileName.ToUpper.Contains(".JPG") Then
@@ -523,6 +527,7 @@ Public Class DashboardView
                 End If
             End If
         Next
+        End Using
         Return True
     End Function
 

@@ -85,13 +85,18 @@ Public Class MapWebTests
     Public Sub M9_ASavedQueryWithAParameterRunFromThePanelDrawsItsFeatures()
         Call New ExternalDataTests().MakeSources()
         File.AppendAllText(pelritoUtils.GetMyDesktopQueriesFile(),
-            vbCrLf & "{" & vbCrLf & "NAME:""Highlight Main St"",DATASOURCE:""Sign"",QUERY:""SELECT foid,AsText(geom) FROM <DATASOURCE> WHERE RoadName='Main St'"",},")
+            vbCrLf & "{" & vbCrLf & "NAME:""Highlight Main St"",DATASOURCE:""Sign"",QUERY:""SELECT foid,AsText(geom) FROM <DATASOURCE> WHERE RoadName='Main St'"",}," &
+            vbCrLf & "{" & vbCrLf & "NAME:""Signs by road and flag"",DATASOURCE:""Sign"",PARAM1NAME:""RoadName"",PARAM2NAME:""deleteflag"",QUERY:""SELECT foid,AsText(geom) FROM <DATASOURCE> WHERE RoadName=<RoadName> AND deleteflag=<deleteflag>"",},")
         Dim view As MapReview = ShowMap()
         Dim q As ExternalQuery = view.panelExternalQuery
 
         view.btnQuery.PerformClick()
         Assert.True(q.Visible)
+        ' A query of two parameters, then one of one: the second parameter goes.
+        q.cboQueries.SelectedItem = "Signs by road and flag"
+        q.btnParam2.Text = "no"
         q.cboQueries.SelectedItem = "Signs on road"
+        Assert.False(q.btnParam2.Visible)
         q.btnParam1.Text = "Main St"
         q.btnRun.PerformClick()
         Assert.Equal("Load 1 matching records?", q.btnLoadResults.Text)

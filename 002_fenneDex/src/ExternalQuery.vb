@@ -118,6 +118,7 @@ Public Class ExternalQuery
         sField = pelritoUtils.getCSVField(0, sParam, ":")
         lbl.Text = sField
         lbl.Visible = True
+        btn.Text = ""
         btn.Visible = True
 
         sName = pelritoUtils.getCSVField(1, sParam, ":")
@@ -132,6 +133,8 @@ Public Class ExternalQuery
 
 
         groupParamaters.Visible = False
+
+        HideParamaterControls()
 
         btnRun.Top = groupParamaters.Top
         btnRun.Visible = True
@@ -266,6 +269,9 @@ Public Class ExternalQuery
         iMAtches = 0
         If cboQueries.Text.StartsWith("Join") Then
             iMAtches = PerformMultiQueryJoin(sJFL)
+
+            btnRun.Text = "Run Query"
+            btnRun.Refresh()
 
         Else
             iMAtches = oDataSource.PerformQuery(cboQueries.Text, lsParams, sJFL)
@@ -531,6 +537,8 @@ Public Class ExternalQuery
 
                     btn = DirectCast(FindControl("btnParam" & (iControl + i).ToString), Button)
 
+                    If btn Is Nothing Then Exit For
+
                     btn.Text = pelritoUtils.getCSVField(i, txtBox.Text, ",")
 
                 Next
@@ -679,7 +687,7 @@ Public Class ExternalQuery
         lsFilter = pelritoUtils.GetConfigSettingSafe("GISFILTER")
 
         sFilterField = pelritoUtils.getCSVField(0, lsFilter, "=")
-        sFilterValue = pelritoUtils.getCSVField(1, lsFilter, "=")
+        sFilterValue = Mid(lsFilter, sFilterField.Length + 2)
 
         sCriteria = " =" & pelritoUtils.sqlTextDelim(sFilterValue)
 

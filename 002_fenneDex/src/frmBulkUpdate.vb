@@ -30,7 +30,7 @@ Public Class frmBulkUpdate
             End Try
             Dim aLines() As String = sResult.Split(Environment.NewLine)
             Dim sTempName As String = kmtUtils.MkUnique(kmtUtils.GetTempFolder() & "\BulkRenameReport.txt")
-            Dim sw As New IO.StreamWriter(sTempName)
+            Using sw As New IO.StreamWriter(sTempName)
             For Each s As String In aLines
                 Dim line As String = ""
                 Dim aFields() As String = s.Split(vbTab)
@@ -42,7 +42,7 @@ Public Class frmBulkUpdate
                     dsd.SimpleQueryWithResults(sSourceName, sUpdateQuery)
                 End If
             Next
-            sw.Close()
+            End Using
             kmtUtils.StartNewApp(sTempName, "", True, False, False)
         End If
     End Sub

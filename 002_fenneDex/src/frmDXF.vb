@@ -105,7 +105,7 @@ Public Class frmDXF
     ''' <summary>
     ''' Any change to the field list shows Save again, after saving hid it.
     ''' </summary>
-    Private Sub chklistFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles chklistFields.SelectedValueChanged
+    Private Sub chklistFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles chklistFields.SelectedValueChanged, chklistFields.ItemCheck
         lnkAccept.Visible = True
     End Sub
 End Class

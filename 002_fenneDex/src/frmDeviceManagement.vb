@@ -374,7 +374,9 @@ Public Class frmDeviceManagement
             Dim sGRP As String = gridMatrix(1, iRow).Value.ToString
             Dim sZIP As String = ZipBackgroundMap(sGRP)
             If sZIP <> "" Then
-                myFTP.SendToFTP(sZIP, "/ManagedMaps/" & Path.GetFileName(sZIP), False)
+                If myFTP.SendToFTP(sZIP, "/ManagedMaps/" & Path.GetFileName(sZIP), False) = False Then
+                    kmtUtils.DeleteFile(sZIP)
+                End If
             End If
 
         Next
@@ -389,10 +391,14 @@ Public Class frmDeviceManagement
 
         myFTP.ReadConfigFromSettings()
         If myFTP.connect(True) = False Then
-            Return True
+            Return False
         End If
 
         If myFTP.SendToFTP(sLocal, sTarget, False) = False Then
+            myFTP.connect(False)
+            RemoveHandler myFTP.eProgressMessage, AddressOf DeviceMantUpdateProgress
+            RemoveHandler myFTP.eErrorMessage, AddressOf DeviceMantUpdateProgress
+            lnkProgress.Visible = False
             Return False
         End If
 
@@ -523,7 +529,7 @@ Public Class frmDeviceManagement
     Private Sub gridMatrix_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridMatrix.CellDoubleClick
         If _bShowingForms = False Then Exit Sub
 
-        Dim iRow As Integer = gridMatrix.CurrentCell.RowIndex
+        Dim iRow As Integer = e.RowIndex
         If iRow < 0 Then Exit Sub
 
         txtJobName.Text = CStr(gridMatrix.Rows.Item(iRow).Cells(0).Value)

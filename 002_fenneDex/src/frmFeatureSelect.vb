@@ -174,7 +174,7 @@ Public Class frmFeatureSelect
         If txtNextSize.Text.Contains("x") = False Then Exit Sub
 
         'if it's already present, then don't bother adding it to the file!
-        If sSizes.Contains(txtNextSize.Text) = True Then Exit Sub
+        If Array.IndexOf(sSizes.Split(","c), txtNextSize.Text) >= 0 Then Exit Sub
 
         'save it
         Dim sNewSizes As String = sSizes + "," + txtNextSize.Text

@@ -17,8 +17,8 @@ Public Class frmGISOverMan
     End Sub
 
     Private Sub SaveFilter()
-        ' Saved as field=value. RestoreFilter reads parts 0 and 1 back with the same "="
-        ' separator.
+        ' Saved as field=value. RestoreFilter reads the field before the first "=" and the
+        ' value as everything after it.
         Dim sFilter = txtFilterField.Text & "=" & txtFilterValue.Text
         kmtUtils.SetConfigSetting("GISFILTER", sFilter)
     End Sub
@@ -58,7 +58,7 @@ Public Class frmGISOverMan
     Private Sub RestoreFilter()
         Dim sFilter = kmtUtils.GetConfigSetting("GISFILTER")
         txtFilterField.Text = kmtUtils.getCSVField(0, sFilter, "=")
-        txtFilterValue.Text = kmtUtils.getCSVField(1, sFilter, "=")
+        txtFilterValue.Text = Mid(sFilter, txtFilterField.Text.Length + 2)
     End Sub
 
     Public Sub myInit(sGIS As String)

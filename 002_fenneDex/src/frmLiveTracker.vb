@@ -57,9 +57,16 @@ Public Class frmLiveTracker
         Dim client As WebClient = New WebClient()
         Dim sURL As String = GetConfigSetting("TRACKERSERVER")
         sURL &= "/Tracker/ixvetorRequestLatestLocation?"
-        sURL &= "company=" & _sCompany & "&device=" & sDevice
+        sURL &= "company=" & _sCompany & "&device=" & Uri.EscapeDataString(sDevice)
 
-        Dim bOK() As Byte = client.DownloadData(sURL)
+        Dim bOK() As Byte = Nothing
+        Try
+            bOK = client.DownloadData(sURL)
+        Catch ex As Exception
+            Return
+        Finally
+            client.Dispose()
+        End Try
         ' Only a reply of 41 to 99 bytes is read as a position, as CSV: user, lat, lng, timestamp.
         ' A longer or shorter reply of more than one byte is shown as text in the user box.
         If bOK.Length > 40 And bOK.Length < 100 Then
@@ -89,12 +96,14 @@ Public Class frmLiveTracker
         Dim sURL As String = GetConfigSetting("TRACKERSERVER")
         Dim bOK() As Byte = Nothing
         sURL &= "/Tracker/ixvetorRequestDailyTrack?"
-        sURL &= "company=" & _sCompany & "&device=" & sDevice & "&dtDateOfInterest=" & StandardURLDate(dtDate)
+        sURL &= "company=" & _sCompany & "&device=" & Uri.EscapeDataString(sDevice) & "&dtDateOfInterest=" & StandardURLDate(dtDate)
         Try
             bOK = client.DownloadData(sURL)
         Catch ex As Exception
             MessageBox.Show("Unable To Request:" & Environment.NewLine & sURL & Environment.NewLine & ex.Message)
             Exit Sub
+        Finally
+            client.Dispose()
         End Try
         Dim sResults As String = ""
         Dim nCount As Integer = 0
@@ -141,7 +150,8 @@ Public Class frmLiveTracker
 
     Private Sub TimerRequet_Tick(sender As Object, e As EventArgs) Handles TimerRequet.Tick
         ' The download runs on the UI thread, so polling pauses while it runs and the next tick
-        ' comes 3000 ms after it finishes. An exception from the request leaves polling stopped.
+        ' comes 3000 ms after it finishes. A failed download is skipped; any other exception from
+        ' the request leaves polling stopped.
         TimerRequet.Enabled = False
         RequestLatestLocation(txtDevice.Text)
         TimerRequet.Enabled = True

@@ -353,10 +353,11 @@ Public Class frmLocalLayerControl
 
         '// Fill the Rectangle with the SolidBrush.
         e.Graphics.FillRectangle(brush, e.Bounds)
+        brush.Dispose()
 
         ' Text is white only on an exactly black swatch and black otherwise.
         e.Graphics.DrawString(cboColor.Items(i).ToString, e.Font,
-                              New SolidBrush(If(rectColor = Color.Black, Color.White, Color.Black)),
+                              If(rectColor = Color.Black, Brushes.White, Brushes.Black),
                               New PointF(e.Bounds.X, e.Bounds.Y))
 
         '// Just to add som spice... the Focus Rectangle. 

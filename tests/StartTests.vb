@@ -63,6 +63,8 @@ Public Class StartTests
         Application.DoEvents()
         Assert.Equal(Environment.UserName, f.txtUsername.Text)
         Assert.NotEqual("", f.txtUsername.Text)
+        ' The data root begins both systems' lines but is neither: Personal stays chosen.
+        Assert.Equal(0, f.cboSystem.SelectedIndex)
 
         ' Setup: a line added and saved twice leaves three systems.
         f.txtSystems.Text &= sRoot & "/C"

@@ -46,9 +46,9 @@ Public Class frmLogin
             For Each sLine In aLine
                 cboSystem.Items.Add(System.IO.Path.GetFileName(sLine) + Space(32) + "," + sLine)
                 txtSystems.Text &= sLine & Environment.NewLine
-                ' The last line containing the saved redirect wins. With no saved redirect,
+                ' The last line equal to the saved redirect wins. With no saved redirect,
                 ' Personal stays selected.
-                If f <> "" And sLine.ToString.Contains(f) Then cboSystem.SelectedIndex = cboSystem.Items.Count - 1
+                If f <> "" And sLine.Trim() = f.Trim() Then cboSystem.SelectedIndex = cboSystem.Items.Count - 1
             Next
             i = 0
             For Each o As Object In cboSystem.Items

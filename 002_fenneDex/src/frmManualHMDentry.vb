@@ -88,7 +88,7 @@ Public Class frmManualHMDentry
                     End If
                     ' Only the first letter of the transition is used, and it is matched against
                     ' the S/P/R/E prefixes of the DCD1 list.
-                    sDCD1 = FindColMatch(dgRaw.Columns(0), sDCD1.Substring(0, 1), False)
+                    If sDCD1 <> "" Then sDCD1 = FindColMatch(dgRaw.Columns(0), sDCD1.Substring(0, 1), False)
                     Dim LR As New List(Of String)
                     LR.Add(sDCD1)
                     LR.Add(sXSP)
@@ -207,12 +207,15 @@ Public Class frmManualHMDentry
             If s1 = s2 Then
                 s1 = rowX.Cells.Item(0).Value.ToString
                 s2 = rowY.Cells.Item(0).Value.ToString
-                If s1.StartsWith("E") Then Return -1
-                If s1.StartsWith("R") Then Return -1
+                Dim b1 As Boolean = s1.StartsWith("E") Or s1.StartsWith("R")
+                Dim b2 As Boolean = s2.StartsWith("E") Or s2.StartsWith("R")
+                If b1 = b2 Then Return 0
+                If b1 Then Return -1
                 Return 1
             Else
-                If kmtutils.ToInt(s1) < kmtutils.ToInt(s2) Then Return -1
-                Return 1
+                If kmtutils.ToDouble(s1) < kmtutils.ToDouble(s2) Then Return -1
+                If kmtutils.ToDouble(s1) > kmtutils.ToDouble(s2) Then Return 1
+                Return 0
             End If
         End Function
     End Class
@@ -312,7 +315,7 @@ Public Class frmManualHMDentry
         If sXSP.Contains("L") Then dSide = -1
         sXSP = sXSP.Replace("L", "")
         sXSP = sXSP.Replace("R", "")
-        Dim dLane As Double = kmtutils.ToDouble(sXSP.Substring(2))
+        Dim dLane As Double = kmtutils.ToDouble(sXSP.Substring(Math.Min(2, sXSP.Length)))
         dLane = dLane - 0.5
         Dim dLW As Double = 5
         Return (dLane * dLW) * dSide
@@ -389,6 +392,7 @@ Public Class frmManualHMDentry
     Private Sub ConvertGridToJFL(ByVal sJFL As String)
         kmtutils.DeleteFile(sJFL)
         Dim sw As New IO.StreamWriter(sJFL)
+        Try
         Dim iFOID As Integer = 0
         Dim dFinalChain As Double = FindLastChain()
         ' All geometry is built relative to this base point: X is the lane offset plus or minus
@@ -535,7 +539,9 @@ Public Class frmManualHMDentry
 
 
         Next
-        sw.Close()
+        Finally
+            sw.Close()
+        End Try
     End Sub
 
     Private Sub lnkLoadOnMap_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkLoadOnMap.LinkClicked

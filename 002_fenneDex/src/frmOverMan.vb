@@ -69,7 +69,7 @@ Public Class frmOverMan
         ' "5" to "1", so AddDataViewRow always gets its five switches.
         For j As Integer = 10 To 2 Step -2
             Dim sVsbl = kmtUtils.GetSetting("LEVEL" & j.ToString(), kmtUtils.GetMyDaldarixFolder() & "\K-Overlay.txt", -1)
-            If sVsbl.Contains(sOverlay) Then
+            If Array.IndexOf(sVsbl.Split(","c), sOverlay) >= 0 Then
                 GenerateOverlayVisibleList += "#"
             Else
                 GenerateOverlayVisibleList += " "
@@ -147,7 +147,7 @@ Public Class frmOverMan
         Dim sFolder As String = GetMainOverlayFolder() & "\" & sParentOverlay
         Dim allFolders() As String = IO.Directory.GetDirectories(sFolder)
         For Each s As String In allFolders
-            lstSubOverlays.Items.Add(IO.Path.GetFileNameWithoutExtension(s))
+            lstSubOverlays.Items.Add(IO.Path.GetFileName(s))
         Next
         ' The parent name is kept so FindIndividualOverlay can rebuild the full path.
         lstSubOverlays.Tag = sParentOverlay
@@ -171,7 +171,8 @@ Public Class frmOverMan
         Return ""
     End Function
     Private Function FindIndividualOverlay() As String
-        ' Needs a selected sub-overlay.
+        ' Returns an empty string when no sub-overlay is selected.
+        If lstSubOverlays.SelectedItem Is Nothing Then Return ""
         Dim sOvrToZoom As Object = GetMainOverlayFolder() & "\" & lstSubOverlays.Tag & "\" & lstSubOverlays.SelectedItem.ToString
         Dim sIndexFile As String = sOvrToZoom & "\index.inx"
 

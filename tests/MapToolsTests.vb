@@ -302,6 +302,10 @@ Public Class MapToolsTests
             Assert.Contains("ACME-PubSign.shp", z.EntryFileNames.Select(Function(s) Path.GetFileName(s)))
         End Using
         Assert.False(File.Exists(sCloud & "/PubKerb-Package.ZIP"))
+        ' With the cloud out of reach, the publish says it failed.
+        pelritoUtils.SetConfigSetting("FTPPORT", "1")
+        f.btnProcess.PerformClick()
+        Assert.Equal("Publishing failed", f.lstProgress.Items(f.lstProgress.Items.Count - 1))
         CloseAllForms()
     End Sub
 

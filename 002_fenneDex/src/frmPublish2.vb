@@ -24,7 +24,7 @@ Public Class frmPublish2
         Dim sZipPackage As String = sTempSHPFolder & "\" & sFeature & "-Package.ZIP"
 
         Try
-            Dim myZip As New Ionic.Zip.ZipFile(sZipPackage)
+            Using myZip As New Ionic.Zip.ZipFile(sZipPackage)
 
             '++ VV3.8.3 GPLv03 added in the All files task.
             Dim ssArr() As String = IO.Directory.GetFiles(sTempSHPFolder, sFeature & ".*")
@@ -40,8 +40,9 @@ Public Class frmPublish2
 
             Next
             myZip.Save()
-            myZip = Nothing
+            End Using
         Catch ex As Exception
+            AddProgressMsg("Zipping " & sFeature & " failed: " & ex.Message)
             Return False
         End Try
 
@@ -74,9 +75,11 @@ Public Class frmPublish2
                 ' Each package goes to /public/ under its own file name. The first failed or
                 ' throwing transfer ends the method.
                 If Not ftp.SendToFTP(f, "/public/" & IO.Path.GetFileName(f), False) Then
+                    ftp.connect(False)
                     Return False
                 End If
             Catch ex As Exception
+                ftp.connect(False)
                 Return False
             End Try
         Next
@@ -137,9 +140,11 @@ Public Class frmPublish2
 
 
         ' Only the .ZIP packages are transferred.
-        PublishFolder(sExportFolder)
-
-        AddProgressMsg("Publishing Complete")
+        If PublishFolder(sExportFolder) Then
+            AddProgressMsg("Publishing Complete")
+        Else
+            AddProgressMsg("Publishing failed")
+        End If
     End Sub
 
     Private Sub chkPublishVideos_CheckedChanged(sender As Object, e As EventArgs)

@@ -35,10 +35,16 @@ Public Class frmTransfer
         AddHandler ftp.eProgressMessage, AddressOf FTPProgrss
         AddHandler ftp.eErrorMessage, AddressOf FTPProgrss
 
-        If ftp.connect(True) = False Then Return -1
+        If ftp.connect(True) = False Then
+            If chkAuto.Checked = True Then Timer1.Enabled = True
+            Return -1
+        End If
 
         list = ftp.GetFileList(sSource)
-        If list Is Nothing Then Return -1
+        If list Is Nothing Then
+            If chkAuto.Checked = True Then Timer1.Enabled = True
+            Return -1
+        End If
 
         iTotalFiles = list.Count
         lblCount.Text = iTotalFiles.ToString & " Files to download"

@@ -80,7 +80,7 @@ Partial Public Class frmUtils
 #End Region
 
     Private Sub lnkTransfer_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkTransfer.LinkClicked
-        If _frmTransfer Is Nothing Then
+        If _frmTransfer Is Nothing OrElse _frmTransfer.IsDisposed Then
             _frmTransfer = New frmTransfer
             _frmTransfer.Show()
         End If
@@ -370,7 +370,7 @@ Partial Public Class frmUtils
         Dim builder As New Text.StringBuilder
 
 
-        Dim reader As New IO.StreamReader(sBAT)
+        Using reader As New IO.StreamReader(sBAT)
 
         Do
             Dim sLine As String = reader.ReadLine
@@ -419,7 +419,7 @@ Partial Public Class frmUtils
 
         Loop Until bFinished
 
-        reader.Close()
+        End Using
 
         If sCurTable <> "" And GetConfigSetting("REMOVEDELETES") = "1" Then
             Dim ext As New DesktopExternalDataSource
@@ -462,6 +462,8 @@ Partial Public Class frmUtils
         ' Read the content.
         Dim responseFromServer As String
         responseFromServer = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
         ' Display the content.
 
         MsgBox(responseFromServer)

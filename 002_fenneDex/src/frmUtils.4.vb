@@ -229,7 +229,7 @@ Partial Public Class frmUtils
         Dim sGPSfile As String = InputBox("Select GPS Track", "K-Console", "D:\My K-Matic Accounts\Telbera K-Matic\source\ProcessedData\Tellevex Reflectivity 2017\M4\CatsEye\MainLine\EB Centre\EB Centre.JFL")
         If sGPSfile = "" Then Exit Sub
         Dim sNewJFL As String = Path.GetDirectoryName(sGPSfile) & "\" & Path.GetFileNameWithoutExtension(sGPSfile) & "-CatsEyeRating.JFL"
-        Dim oStream As New StreamWriter(sNewJFL)
+        Using oStream As New StreamWriter(sNewJFL)
         Dim sFileName As String = Path.GetFileNameWithoutExtension(sGPSfile)
         Dim sParent As String = GetFolderLevel(0, sGPSfile).ToUpper
         Dim sRoad As String = GetFolderLevel(1, sGPSfile)
@@ -288,7 +288,7 @@ Partial Public Class frmUtils
             If i >= myJPG.Length Then i = 0
             lFOID += 1
         Next
-        oStream.Close()
+        End Using
     End Sub
 #End Region
 

@@ -188,7 +188,7 @@ Partial Public Class frmUtils
 
                         End If
                     Else
-
+                        osRepW.WriteLine("  " & sError)
                     End If
 
 
@@ -703,7 +703,7 @@ Partial Public Class frmUtils
 
             If bResAsCSV Then
                 If oOutCSV IsNot Nothing Then
-                    oOutCSV.WriteLine(sFOID & "," & sLocDesc & "," & sResult)
+                    oOutCSV.WriteLine(CsvField(sFOID) & "," & CsvField(sLocDesc) & "," & CsvField(sResult))
                 End If
             Else
                 'UPDATE SOURCE OR SQLITE
@@ -717,6 +717,12 @@ Partial Public Class frmUtils
         If oOutCSV IsNot Nothing Then oOutCSV.Close()
 
 
+    End Function
+
+    Private Function CsvField(s As String) As String
+        If s Is Nothing Then Return ""
+        If s.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return s
+        Return """" & s.Replace("""", """""") & """"
     End Function
 
     Private Function RemovePreDescripedRoads(sJFL As String) As Integer

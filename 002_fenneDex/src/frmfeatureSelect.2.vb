@@ -62,7 +62,7 @@ Public Class frmfeatureSelect2
     End Sub
 
     Private Sub ListBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox2.SelectedIndexChanged
-        txtSize.Text = ListBox2.Items(ListBox2.SelectedIndex)
+        If ListBox2.SelectedIndex > -1 Then txtSize.Text = ListBox2.Items(ListBox2.SelectedIndex)
     End Sub
 
     Private Sub UpdateStandardShapes()
@@ -71,6 +71,7 @@ Public Class frmfeatureSelect2
         If s = "" Then Exit Sub
         _sFixedSizes = s
         pelritoUtils.SetConfigSetting("POLYSHAPES", _sFixedSizes)
+        ListBox2.Items.Clear()
         ListBox2.Items.AddRange(_sFixedSizes.Replace(" ", "").Split(","))
     End Sub
 

@@ -233,6 +233,7 @@ Module gtmkMapUtils
 
         Dim strMapInfo As New IO.StreamReader(tfwFile)
         Dim st1 As String
+        Try
 
 
         If IO.Path.GetExtension(tfwFile).ToUpper = ".TAB" Then
@@ -315,7 +316,9 @@ Module gtmkMapUtils
             dY = dY - dExtentsY
         End If
 
-        strMapInfo.Close()
+        Finally
+            strMapInfo.Close()
+        End Try
 
         Return True
 

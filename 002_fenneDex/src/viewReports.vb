@@ -39,8 +39,11 @@ Public Class viewReports
         ' RemoveAt shifts the later controls down one place, so the index only advances when
         ' nothing was removed.
         Do Until i >= Me.Controls.Count
-            If Me.Controls.Item(i).Name.StartsWith("reportUser") Then
+            Dim ctl As Control = Me.Controls.Item(i)
+            If ctl.Name.StartsWith("reportUser") Then
+                RemoveHandler DirectCast(ctl, viewSingleReport).eClickedReportRow, AddressOf eClickedReportRow
                 Me.Controls.RemoveAt(i)
+                ctl.Dispose()
             Else
                 i += 1
             End If

@@ -218,6 +218,7 @@ Partial Public Class viewSettings
 
         ' Tag keeps the name as it was loaded, so a later save can pass the old name alongside
         ' a renamed Text.
+        If cboUsers.SelectedItem Is Nothing Then Exit Sub
         cboUsers.Tag = cboUsers.SelectedItem.ToString
 
         ' An entry starting with "<" is the placeholder for adding a user. Tag is cleared so
@@ -652,10 +653,15 @@ Partial Public Class viewSettings
         myForm.ReadConfigFromSettings()
 
         If Not myForm.Connect(True) Then
+            RemoveHandler myForm.eProgressMessage, AddressOf KAssetUpdateProgress
+            RemoveHandler myForm.eErrorMessage, AddressOf KAssetUpdateProgress
             Return False
         End If
 
         If Not myForm.RetrieveFromFTP("\public\Apps.zip", sSourceFile, False) Then
+            RemoveHandler myForm.eProgressMessage, AddressOf KAssetUpdateProgress
+            RemoveHandler myForm.eErrorMessage, AddressOf KAssetUpdateProgress
+            myForm.Connect(False)
             Return False
         End If
 
@@ -673,7 +679,7 @@ Partial Public Class viewSettings
         ' The download overwrites the link text with progress messages, so the original
         ' caption is put back afterwards.
         Dim sOrig As String = lnkAppDownload.Text
-        DownloadAppZip()
+        If Not DownloadAppZip() Then MessageBox.Show(lnkAppDownload.Text)
         lnkAppDownload.Text = sOrig
     End Sub
 
@@ -686,15 +692,15 @@ Partial Public Class viewSettings
 
     Private Sub SendHTTPEmail(sRecip As String, sTitle As String, sBody As String)
 
-        ' Each placeholder is replaced by plain text substitution, so values go into the URL
-        ' exactly as passed.
+        ' Each placeholder is replaced by plain text substitution; the title and body are
+        ' escaped for the URL first.
         Dim sURL As String = GetTrackingServer() & "/Tracker/kmobileEmail?msgId=<MSGID>&sRecipient=<RECIP>&sTitle=<TITLE>&sBody=<BODY>"
         ' Now.Ticks counts 100-nanosecond intervals, giving a different msgId on each call
         ' made at a different time.
         sURL = sURL.Replace("<MSGID>", Now.Ticks)
         sURL = sURL.Replace("<RECIP>", sRecip)
-        sURL = sURL.Replace("<TITLE>", sTitle)
-        sURL = sURL.Replace("<BODY>", sBody)
+        sURL = sURL.Replace("<TITLE>", Uri.EscapeDataString(sTitle))
+        sURL = sURL.Replace("<BODY>", Uri.EscapeDataString(sBody))
 
         ' The message is sent by navigating the embedded browser, which is brought to the
         ' top-left and in front of the other controls.

@@ -7,12 +7,12 @@ set -eu
 top=$(cd "$(dirname "$0")" && pwd)
 export MONO_IOMAP=all LANG=en_GB.UTF-8
 . "$top/.ci/services"
-dotnet build "$top/002_fenneDex/src" 2>&1 | grep -E " error |Build succeeded" | sort -u
-app="$top/002_fenneDex/src/bin/Debug/net48"
+dotnet build "$top/fenneDex/src" 2>&1 | grep -E " error |Build succeeded" | sort -u
+app="$top/fenneDex/src/bin/Debug/net48"
 root="${DATAROOT:-$HOME/Daldarix}"
 mkdir -p "$root/DesktopData"
 [ -n "${DATAROOT:-}" ] && echo -n "$root" > "$app/Redirect.txt"
-[ -f "$root/DesktopData/K-DB.sqlite" ] || sqlite3 "$root/DesktopData/K-DB.sqlite" < "$top/001_welsaRio/src/K-DB.sql"
+[ -f "$root/DesktopData/K-DB.sqlite" ] || sqlite3 "$root/DesktopData/K-DB.sqlite" < "$top/welsaRio/src/K-DB.sql"
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1920x1200x24 >/dev/null 2>&1 & sleep 1; }

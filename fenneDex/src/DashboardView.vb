@@ -456,18 +456,18 @@ Public Class DashboardView
     Private Function DownloadZips() As Boolean
         Dim sFile As String = GetTempFolder() & "\DBs.zip"
         Dim sIFile As String = GetTempFolder() & "\ImageLibrary.zip"
-        Dim kMAp As New kmtIFTP
-        AddHandler kMAp.eProgressMessage, AddressOf KAssetUpdateProgress
-        AddHandler kMAp.eErrorMessage, AddressOf KAssetUpdateProgress
-        kMAp.ReadConfigFromSettings()
-        If Not kMAp.connect(True) Then Return False
-        If Not kMAp.RetrieveFromFTP("\public\DBs.zip", sFile, False) Then
-            kMAp.connect(False)
+        Dim kFTP As New kmtIFTP
+        AddHandler kFTP.eProgressMessage, AddressOf KAssetUpdateProgress
+        AddHandler kFTP.eErrorMessage, AddressOf KAssetUpdateProgress
+        kFTP.ReadConfigFromSettings()
+        If Not kFTP.connect(True) Then Return False
+        If Not kFTP.RetrieveFromFTP("\public\DBs.zip", sFile, False) Then
+            kFTP.connect(False)
             Return False
         End If
-        kMAp.connect(False)
-        RemoveHandler kMAp.eProgressMessage, AddressOf KAssetUpdateProgress
-        RemoveHandler kMAp.eErrorMessage, AddressOf KAssetUpdateProgress
+        kFTP.connect(False)
+        RemoveHandler kFTP.eProgressMessage, AddressOf KAssetUpdateProgress
+        RemoveHandler kFTP.eErrorMessage, AddressOf KAssetUpdateProgress
         Return True
     End Function
 

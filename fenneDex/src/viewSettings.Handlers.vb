@@ -644,32 +644,32 @@ Partial Public Class viewSettings
     Private Function DownloadAppZip() As Boolean
 
         Dim sSourceFile As String = pelritoUtils.GetTempFolder & "\Apps.zip"
-        Dim myForm As New pelritoIFTP
+        Dim myFTP As New pelritoIFTP
 
-        AddHandler myForm.eProgressMessage, AddressOf KAssetUpdateProgress
-        AddHandler myForm.eErrorMessage, AddressOf KAssetUpdateProgress
+        AddHandler myFTP.eProgressMessage, AddressOf KAssetUpdateProgress
+        AddHandler myFTP.eErrorMessage, AddressOf KAssetUpdateProgress
 
         'select server type from coonfig
-        myForm.ReadConfigFromSettings()
+        myFTP.ReadConfigFromSettings()
 
-        If Not myForm.Connect(True) Then
-            RemoveHandler myForm.eProgressMessage, AddressOf KAssetUpdateProgress
-            RemoveHandler myForm.eErrorMessage, AddressOf KAssetUpdateProgress
+        If Not myFTP.Connect(True) Then
+            RemoveHandler myFTP.eProgressMessage, AddressOf KAssetUpdateProgress
+            RemoveHandler myFTP.eErrorMessage, AddressOf KAssetUpdateProgress
             Return False
         End If
 
-        If Not myForm.RetrieveFromFTP("\public\Apps.zip", sSourceFile, False) Then
-            RemoveHandler myForm.eProgressMessage, AddressOf KAssetUpdateProgress
-            RemoveHandler myForm.eErrorMessage, AddressOf KAssetUpdateProgress
-            myForm.Connect(False)
+        If Not myFTP.RetrieveFromFTP("\public\Apps.zip", sSourceFile, False) Then
+            RemoveHandler myFTP.eProgressMessage, AddressOf KAssetUpdateProgress
+            RemoveHandler myFTP.eErrorMessage, AddressOf KAssetUpdateProgress
+            myFTP.Connect(False)
             Return False
         End If
 
-        myForm.Connect(False)
+        myFTP.Connect(False)
 
-        ' The handlers are detached so this form is not kept as a listener by myForm.
-        RemoveHandler myForm.eProgressMessage, AddressOf KAssetUpdateProgress
-        RemoveHandler myForm.eErrorMessage, AddressOf KAssetUpdateProgress
+        ' The handlers are detached so this form is not kept as a listener by myFTP.
+        RemoveHandler myFTP.eProgressMessage, AddressOf KAssetUpdateProgress
+        RemoveHandler myFTP.eErrorMessage, AddressOf KAssetUpdateProgress
 
         Return True
 

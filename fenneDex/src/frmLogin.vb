@@ -31,7 +31,6 @@ Public Class frmLogin
         Dim sLine As String
         Dim aLine() As String
         Dim f As String
-        Dim i As Integer
 
         cboSystem.Items.Clear()
         cboSystem.Items.Add("Personal")
@@ -49,10 +48,6 @@ Public Class frmLogin
                 ' The last line equal to the saved redirect wins. With no saved redirect,
                 ' Personal stays selected.
                 If f <> "" And sLine.Trim() = f.Trim() Then cboSystem.SelectedIndex = cboSystem.Items.Count - 1
-            Next
-            i = 0
-            For Each o As Object In cboSystem.Items
-                i += 1
             Next
         End If
 

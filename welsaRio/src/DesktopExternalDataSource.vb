@@ -1100,7 +1100,7 @@ Public Class DesktopExternalDataSource
                 Dim iAge As Integer = CInt(Date.Today.Subtract(dtVisited).TotalDays)
                 sLine = pelritoUtils.ReplaceJSONfield("Age", iAge.ToString, sLine)
                 Dim sPeriod As String = CalcPeriod(dtVisited)
-                sLine = pelritoUtils.ReplaceJSONfield("Period", sPeriod.ToString, sLine)
+                sLine = pelritoUtils.ReplaceJSONfield("Period", sPeriod, sLine)
                 objWriter.WriteLine(sLine)
             Next
             objWriter.Close()

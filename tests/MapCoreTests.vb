@@ -29,7 +29,7 @@ Public Class MapCoreTests
     <Fact>
     Public Sub M1_AJobOpensFromKDBAndFromAJFLFile()
         Dim sRoot As String = NewDataRoot()
-        Dim sJob1 As String = WriteJob(sRoot, "Job1", "bob", SIGN, KERB, PATCH)
+        Dim sJob1 As String = WriteJob(sRoot, "Job1", "bob", SIGN, KERB.Replace("Granite", "Pórfido"), PATCH)
         LoadIntoKDB(sJob1, "bob")
         LoadIntoKDB(WriteJob(sRoot, "Job2", "bob", SIGN.Replace("S1", "S9")), "bob")
         Dim f As frmMain = ShowMain()
@@ -43,6 +43,8 @@ Public Class MapCoreTests
         Assert.Equal("K1,P1,S1", FOIDs(view))
         Assert.Equal("Job1.JFL", Path.GetFileName(kmtDataEngine.GetCurrentJob()))
         Assert.Equal("Daldarix Desktop - bob - Job1", f.Text)
+        ' Attributes keep their accented letters through K-DB.
+        Assert.Contains("Material:""Pórfido""", File.ReadAllText(kmtDataEngine.GetCurrentJob()))
 
         view.OpenJobFile(sJob1)
         Assert.Equal("K1,P1,S1", FOIDs(view))

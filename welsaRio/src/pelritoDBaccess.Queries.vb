@@ -140,7 +140,7 @@ Partial Public Class pelritoDBaccess
                     sFOID = _pelritoCN.GetString(0)
                     ReDim str((_pelritoCN.GetAllBytes(Nothing)) - 1)
                     _pelritoCN.GetAllBytes(str)
-                    Dim sJSON As String = System.Text.ASCIIEncoding.ASCII.GetString(str)
+                    Dim sJSON As String = System.Text.Encoding.UTF8.GetString(str)
                     If bCommitJobNames Then
                         'WEB uses record-set for JOBNAME.
                         Dim sJOBname As String = _pelritoCN.GetString(2)
@@ -1394,7 +1394,7 @@ Partial Public Class pelritoDBaccess
                     Dim sClass As String = _pelritoCN.GetString(4)
                     ReDim str(iLen - 1)
                     _pelritoCN.GetAllBytes(str)
-                    Dim sJSON As String = System.Text.ASCIIEncoding.ASCII.GetString(str)
+                    Dim sJSON As String = System.Text.Encoding.UTF8.GetString(str)
                     If sJSON.Contains(".JPG") Then
                         Dim sJPGInfo As String = ExtractJPGInfo(sFOID, sJOBname, sUser, sClass, sJSON)
                         If sJPGInfo <> "" Then

@@ -224,13 +224,13 @@ Partial Public Class pelritoDBaccess
         Public Sub InsertBlob(sFOID As String, sJSON As String)
             If _bLITE Then
                 Dim cmd As SQLite.SQLiteCommand = New SQLite.SQLiteCommand("UPDATE tblFeatures SET attribs=? WHERE foid='" & Replace(sFOID, "'", "''") & "'", _cnLITE)
-                Dim theBytes() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes(sJSON)
+                Dim theBytes() As Byte = System.Text.Encoding.UTF8.GetBytes(sJSON)
                 Dim sqlParameter As New SQLite.SQLiteParameter("@attribs", DbType.Binary, theBytes.Length, ParameterDirection.Input, False, 0, 0, Nothing, DataRowVersion.Current, theBytes)
                 cmd.Parameters.Add(sqlParameter) ' Since a command is reusable you can add different param classes each time thru your loop and just call .ExecuteNonQuery() to insert multiple blobs
                 cmd.ExecuteNonQuery()
             Else
                 Dim cmd As OleDbCommand = New OleDbCommand("UPDATE tblFeatures SET attribs=? WHERE foid='" & Replace(sFOID, "'", "''") & "'", _cn)
-                Dim pgBytes() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes(sJSON)
+                Dim pgBytes() As Byte = System.Text.Encoding.UTF8.GetBytes(sJSON)
                 Dim pgParameter As OleDbParameter = New OleDbParameter("@attribs", OleDbType.LongVarBinary, pgBytes.Length, ParameterDirection.Input, False, 0, 0, Nothing, DataRowVersion.Current, pgBytes)
                 cmd.Parameters.Add(pgParameter)
                 cmd.ExecuteNonQuery()

@@ -281,12 +281,13 @@ Partial Public Class pelritoDBaccess
         Dim sJOBname As String = System.IO.Path.GetFileNameWithoutExtension(sFile)
         Dim sUpdate As String = "UPDATE tblJobs set " & sCountField & "=" & iNewCount.ToString & " WHERE jobname=" & sqlTextDelim(sJOBname)
         If Connect() = False Then
-            Return True
+            Return False
         End If
         _pelritoCN.ExecuteNonQuery(sUpdate)
         _pelritoCN.Close()
         sJOBname = FindOriginalJobName(sFile) 'unique JOB.
         AddWebMaticsSentComment(sJOBname, sUser, iNewCount)
+        Return True
     End Function
 
     Private Function RemovePartialSuffix(sJobName As String) As String

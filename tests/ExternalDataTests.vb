@@ -67,6 +67,20 @@ Public Class ExternalDataTests
 
         Assert.Equal(1, ds.PerformQuery("Lights", New List(Of String), sJFL))
         Assert.Equal("L1", pelritoUtils.ExtractJSONfield("_FOID", File.ReadAllText(sJFL)))
+
+        ' A query with a sub-query (before the "|") runs through without a dialog.
+        File.AppendAllText(pelritoUtils.GetMyDesktopQueriesFile(), vbCrLf & "{" & vbCrLf & "NAME:""Kept signs"",DATASOURCE:""Sign"",QUERY:""SELECT foid FROM signs WHERE deleteflag='no'|SELECT foid,AsText(geom),RoadName FROM <DATASOURCE> WHERE foid IN (<SubQuery>)"",},")
+        Dim lstShown As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).ToList.ForEach(Sub(f)
+                                                                                                                       lstShown.Add(f.Text)
+                                                                                                                       f.Close()
+                                                                                                                   End Sub)
+        tmr.Start()
+        Assert.Equal(1, New DesktopExternalDataSource().PerformQuery("Kept signs", New List(Of String), sJFL))
+        tmr.Stop()
+        Assert.Equal("S1", pelritoUtils.ExtractJSONfield("_FOID", File.ReadAllText(sJFL)))
+        Assert.Empty(lstShown)
     End Sub
 
     <Fact>

@@ -822,7 +822,7 @@ Partial Public Class pelritoDBaccess
     Private Function PerformSubQuery(sSQL As String) As String
         Dim sResult As String = ""
         sSQL = getCSVField(0, sSQL, "|")
-        MsgBox(sSQL)
+        logtofile(sSQL)
         _pelritoCN.initReader(sSQL)
         Try
             If _pelritoCN.HasRows Then
@@ -836,7 +836,7 @@ Partial Public Class pelritoDBaccess
         Catch ex As Exception
             ShowError("SubQuery:" & sSQL & Environment.NewLine & ex.Message)
         End Try
-        MsgBox(sResult)
+        logtofile(sResult)
         Return sResult.Trim(","c)
     End Function
 

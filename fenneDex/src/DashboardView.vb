@@ -68,7 +68,7 @@ Public Class DashboardView
         _sKey = kmtUtils.GetConfigSetting("KEY")
         _sURL = kmtUtils.GetConfigSetting("TRACKERSERVER")
         ' When TRACKERSERVER is empty, a built-in address is used.
-        If _sURL = "" Then _sURL = "http://203.0.113.10"
+        If _sURL = "" Then _sURL = "https://203.0.113.10"
         Dim sHomep As String = kmtUtils.GetConfigSetting("HOMEPAGE")
         If sHomep = "" Then sHomep = "totals"
         btnLocations.Visible = True

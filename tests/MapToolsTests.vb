@@ -70,6 +70,9 @@ Public Class MapToolsTests
     Public Sub M8_AssignWritesAJobForEachUserWithTheFeaturesInTheDrawnArea()
         Dim sRoot As String = NewDataRoot()
         pelritoUtils.SetConfigSetting("DISABLECLOUD", "0")
+        ' The job template's second field token lacks its ">"; the first is still filled in.
+        Directory.CreateDirectory(pelritoUtils.GetMyDaldarixDesktopDataFolder() & "/outbox")
+        File.WriteAllText(pelritoUtils.GetMyDaldarixDesktopDataFolder() & "/outbox/Templated.JFL", "{_CLASS:""Task"",TaskOf:""<PARENTFOID>"",SignType:""<INSERTFIELD-SignType>"",Note:""<INSERTFIELD-Note""},")
         Dim view As MapReview = ShowJob(WriteJob(sRoot, "Job1", SIGN, KERB, PATCH, SIGN.Replace("S1", "S9").Replace("300100.000 250100.000", "300500.000 250500.000")))
         Dim bSyncNow As Boolean = False
         AddHandler view.eSyncTimerNow, Sub() bSyncNow = True
@@ -86,12 +89,15 @@ Public Class MapToolsTests
         ClickOn(f.lnkProcess)
         Assert.Equal("P1,S1", String.Join(",", view._myMap.lstFeatures.Select(Function(x) x.sFOID).OrderBy(Function(s) s)))
         f.lnkRecipients.Text = "bob,ann"
+        WhenShown(Function(x) Not TypeOf x Is frmMsgBox AndAlso x.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"),
+                  Sub(x) x.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick())
         WhenShown(Function(x) TypeOf x Is frmMsgBox, Sub(x) CType(x, frmMsgBox).btn2.PerformClick())
         f.btnGo.PerformClick()
 
         For Each sUser As String In {"bob", "ann"}
             Dim sJob As String = Directory.GetFiles(pelritoUtils.GetMyDaldarixDesktopDataFolder() & "/Outbox/" & sUser, "*.JFL").Single
             Assert.Equal("P1,S1", FOIDs(File.ReadAllLines(sJob).Skip(1)))
+            Assert.Contains("TaskOf:""S1"",SignType:""Stop""", File.ReadAllText(sJob))
         Next
         Assert.True(bSyncNow)
         ' Closing leaves assign mode: the whole job is back and a click selects again.

@@ -270,12 +270,12 @@ Public Class frmAssign
     End Function
 
     ''' <summary>
-    ''' Finds the first "&lt;INSERTFIELD-name&gt;" token and returns its name. A token at position 0
-    ''' returns "", as does one with no closing "&gt;".
+    ''' Finds the first "&lt;INSERTFIELD-name&gt;" token and returns its name. A token with no
+    ''' closing "&gt;" returns "".
     ''' </summary>
     Private Function GetIDFieldFromTemplate(sFullTemplateContents As String) As String
-        Dim iPos As Integer = sFullTemplateContents.IndexOf("<INSERTFIELD")
-        If iPos <= 0 Then Return ""
+        Dim iPos As Integer = sFullTemplateContents.IndexOf("<INSERTFIELD-")
+        If iPos < 0 Then Return ""
         ' Skips the 13 characters of "<INSERTFIELD-". For "x<INSERTFIELD-RoadName>", iPos goes
         ' from 1 to 14, the ">" is at 22, and Substring(14, 8) gives "RoadName".
         iPos += 13
@@ -311,9 +311,11 @@ Public Class frmAssign
             sTemplateContents = sTemplateContents.Replace("<PARENTGEOM>", sPARENTGEOM)
 
             ' Each pass replaces one token name with that field's value from the parent record; a
-            ' field missing from the record gives whatever ExtractJSONfield returns for it.
+            ' field missing from the record gives whatever ExtractJSONfield returns for it. A token
+            ' with no closing ">" ends the passes and stays as written.
             Do While sTemplateContents.Contains("<INSERTFIELD-")
                 Dim sInsertField As String = GetIDFieldFromTemplate(sTemplateContents)
+                If sInsertField = "" Then Exit Do
                 Dim sValue As String = kmtUtils.ExtractJSONfield(sInsertField, sRec)
                 sTemplateContents = sTemplateContents.Replace("<INSERTFIELD-" & sInsertField & ">", sValue)
             Loop

@@ -266,9 +266,12 @@ Public Class MapToolsTests
         f.dgRaw.Rows.Add("P| Point", "10", "BCRW|Wheel Track Major Cracking", "", "", "L1", "3.5", "", "", "")
         f.dgRaw.Rows.Add("S| Start", "20", "BCRN|Whole Carriageway Minor Cracking", "", "", "L1", "3.5", "", "", "")
         f.dgRaw.Rows.Add("E| End", "50", "BCRN|Whole Carriageway Minor Cracking", "", "", "L1", "3.5", "", "", "")
+        f.dgRaw.Rows.Add("P| Point", "60", "CW|Carriageway Width", "", "", "L1", "7.3", "", "", "")
         ClickOn(f.lnkLoadOnMap)
         Assert.Equal("ManualHMD.JFL", Path.GetFileName(kmtDataEngine.GetCurrentJob().Replace("\", "/")))
-        Assert.Equal({"Defect_Point", "Defect_Polygon"}, view._myMap.lstFeatures.Select(Function(x) x.sCLASS))
+        Assert.Equal({"Defect_Point", "Defect_Polygon", "Carriageway_Polygon"}, view._myMap.lstFeatures.Select(Function(x) x.sCLASS))
+        ' An inventory row at a point spans no chainage.
+        Assert.Equal({200060.0}, view._myMap.lstFeatures(2).NodeList.Select(Function(p) p.Y).Distinct())
         CloseAllForms()
     End Sub
 

@@ -431,7 +431,8 @@ Public Class frmManualHMDentry
                 sJ &= kmtutils.mkJSONpair("_FOID", sFOID) & ","
                 sJ &= kmtutils.mkJSONpair("XSP", sXSP) & ","
                 sJ &= kmtutils.mkJSONpair("SECTIONREF", txtSectionID.Text) & ","
-                Dim dEndChain As Double = 0
+                ' A point row ends where it starts.
+                Dim dEndChain As Double = sChn
                 If sDCD1.StartsWith("S") Or sDCD1.StartsWith("R") Then
                     ' iFOID advances once for every row walked, written or not, and the loop stops
                     ' at the first row with no transition, so iFOID + 1 is always the row after

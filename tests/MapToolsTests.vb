@@ -401,6 +401,10 @@ Public Class MapToolsTests
         WhenShown(Function(x) TypeOf x Is frmRate, Sub(x)
                                                        Dim r As frmRate = x
                                                        sFirst = r.lblCount.Text & " " & r.lblPhoto.Text
+                                                       ' A rating given while paused is saved for the photo shown.
+                                                       r.btnR4.PerformClick()
+                                                       WhenShown(Function(m) m IsNot r AndAlso m.Controls.OfType(Of Button).Any(Function(b) b.Text = "OK"), Sub(m) m.Controls.OfType(Of Button).First().PerformClick())
+                                                       r.btnSave.PerformClick()
                                                        r.chkSections.Checked = True
                                                        r.btnPlay.PerformClick()
                                                        Do While Not r.panelRateNow.Visible AndAlso r.lblCount.Text <> "12/12"
@@ -412,6 +416,38 @@ Public Class MapToolsTests
         GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.contextCatsPopup, {New ToolStripItemClickedEventArgs(f.mnuRateEyes)})
         Assert.Equal("1/12 CE_0001.JPG", sFirst)
         Assert.Equal("Rate Images 0 to 4 Now at CE_0005.JPG", sSection)
+        Assert.Equal("Poor", pelritoUtils.ExtractJSONfield("Rating", File.ReadAllLines(sLane & "/CatsEyeRating.JFL")(0)))
+        CloseAllForms()
+    End Sub
+
+    ' Marker posts go to each chosen reflectivity lane from the nearest post in its direction; a
+    ' lane not yet processed is passed over, and a menu item with no lane chosen does nothing.
+    <Fact>
+    Public Sub M23_InsertMarkerPostsTakesTheNearestPostInTheLanesDirection()
+        Dim sRoot As String = NewDataRoot()
+        pelritoUtils.SetConfigSetting("KELLYROOTRAW", sRoot & "/raw")
+        pelritoUtils.SetConfigSetting("KELLYROOTPROCESSED", sRoot & "/processed")
+        For Each sLane As String In {"NB Left", "SB Left"}
+            Directory.CreateDirectory(sRoot & "/raw/Proj1/A1/Reflectivity/MainLine/" & sLane)
+            Directory.CreateDirectory(sRoot & "/processed/Proj1/A1/Reflectivity/MainLine/" & sLane)
+        Next
+        Dim sJFL As String = sRoot & "/processed/Proj1/A1/Reflectivity/MainLine/NB Left/Reflect.JFL"
+        File.WriteAllLines(sJFL, {SIGN.Replace("300100.000 250100.000", "300000 250000")})
+        File.WriteAllLines(sRoot & "/raw/Proj1/A1/Reflectivity/Market Post Assets.csv",
+                           {"USRN,ROADNAME,EASTING,NORTHING,LINEPOS,LINETYPE,MARKERCLASS,MARKERREF,DISTANCE,LENGTH,WIDTH,COLOUR,ASSETTYPE,DIRECTION,STATUS,LOCATION,CARRIAGEWY,LASTVISDAT,LASTVISIT",
+                            "U100,Main St,300010,250000,,,,,,,,,,N/B,Live,MP 1.2,,,", "U200,Main St,300002,250000,,,,,,,,,,S/B,Live,MP 9.9,,,"})
+        ClickOn(ShowJob(WriteJob(sRoot, "Job1", KERB)).lnkMXProcess)
+        Dim f As frmKellysv2 = OpenForm(Of frmKellysv2)()
+        f.cboProjects.Text = "Proj1"
+        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.contextCatsPopup, {New ToolStripItemClickedEventArgs(f.mnuRateEyes)})
+        ClickOn(f.lblProecesisingReflectivity)
+        For Each row As DataGridViewRow In f.dgReflectivity.Rows
+            row.Selected = True
+        Next
+        f.mnuInsertMarkerPostRefeferences.PerformClick()
+        Dim sLine As String = File.ReadAllLines(sJFL)(0)
+        Assert.Equal("MP 1.2", pelritoUtils.ExtractJSONfield("MARKERLOC", sLine))
+        Assert.Equal("U100", pelritoUtils.ExtractJSONfield("MARKERUSRN", sLine))
         CloseAllForms()
     End Sub
 

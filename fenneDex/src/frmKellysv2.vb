@@ -597,7 +597,7 @@ Public Class frmKellysv2
                 Dim dClosestDist As Double = 100
                 Dim sClosestLine As String = ""
                 For Each sMark In sMarkerLines
-                    Dim sDir As String = getCSVField(14, sMark, ",")
+                    Dim sDir As String = getCSVField(13, sMark, ",")
                     If sDir.Contains(sDirection) Or sDirection = "" Then
                         Try
                             Dim pMark As New dPT3d(getCSVFieldN(2, sMark, ","), getCSVFieldN(3, sMark, ","), 0)
@@ -612,7 +612,7 @@ Public Class frmKellysv2
                 Next
                 If sClosestLine <> "" Then
                     sReflectLine = ReplaceJSONfield("MARKERLOC", getCSVField(15, sClosestLine, ","), sReflectLine)
-                    sReflectLine = ReplaceJSONfield("MARKERUSRN", getCSVField(14, sClosestLine, ","), sReflectLine)
+                    sReflectLine = ReplaceJSONfield("MARKERUSRN", getCSVField(0, sClosestLine, ","), sReflectLine)
                 End If
             End If
             sw.WriteLine(sReflectLine)
@@ -626,6 +626,9 @@ Public Class frmKellysv2
             Return
         End If
         Dim sJFL As String = GetFirstFileMatch(sInputFolder, "*.JFL")
+        If sJFL = "" Then
+            Return
+        End If
 
         ' There is one marker CSV per road, in the raw Reflectivity folder, and it is shared by
         ' every section and lane of that road.
@@ -738,10 +741,11 @@ Public Class frmKellysv2
         ShowBusy(False)
     End Sub
     ''' <summary>
-    ''' The action applies to the grid's current row and is chosen by menu item name. Progress is
-    ''' reloaded afterwards, even when the action returned early.
+    ''' The action applies to the grid's current row, if there is one, and is chosen by menu item
+    ''' name. Progress is reloaded afterwards, even when the action returned early.
     ''' </summary>
     Private Sub contextCatsPopup_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles contextCatsPopup.ItemClicked
+        If gridCatsEye.CurrentRow Is Nothing Then Return
         Dim sRoad As String = gridCatsEye.CurrentRow.Cells(0).Value.ToString
         Dim sSection As String = gridCatsEye.CurrentRow.Cells(1).Value.ToString
         Dim sLane As String = gridCatsEye.CurrentRow.Cells(2).Value.ToString
@@ -943,6 +947,7 @@ Public Class frmKellysv2
     End Sub
 
     Private Sub mnuLoadReflectivity_Click(sender As Object, e As EventArgs) Handles mnuLoadReflectivity.Click
+        If dgReflectivity.CurrentRow Is Nothing Then Return
         Dim sRoad As String = dgReflectivity.CurrentRow.Cells(0).Value.ToString
         Dim sSection As String = dgReflectivity.CurrentRow.Cells(1).Value.ToString
         Dim sLane As String = dgReflectivity.CurrentRow.Cells(2).Value.ToString
@@ -951,6 +956,7 @@ Public Class frmKellysv2
 
     Private Sub mnuLoadTrajectoryJFL_Click(sender As Object, e As EventArgs) Handles mnuLoadTrajectoryJFL.Click
         Dim row As DataGridViewRow = dgMX.CurrentRow
+        If row Is Nothing Then Return
         Dim sRoad As String = row.Cells(0).Value.ToString
         Dim sSection As String = row.Cells(1).Value.ToString
         Dim sLane As String = row.Cells(2).Value.ToString

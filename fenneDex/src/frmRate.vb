@@ -194,7 +194,7 @@ Public Class frmRate
                 _iSectionStartInx = _iCurrent
             End If
             ' Each tick stores the current rating for the photo being left; advancing stops at the
-            ' last photo.
+            ' last photo, which the ticks then rate where it stands.
             _iRatings(_iCurrent) = _iCurrentRating
             _iCurrent += 1
             ShowImage(_iCurrent)
@@ -215,10 +215,14 @@ Public Class frmRate
                     End If
                 End If
             End If
+        ElseIf _iCurrent < _iCount Then
+            _iRatings(_iCurrent) = _iCurrentRating
         End If
     End Sub
     Private Sub SetRating(iVal As Integer)
         _iCurrentRating = iVal
+        ' The photo shown takes the rating at once, whether playing, paused or scrolled to.
+        If _iCurrent < _iCount Then _iRatings(_iCurrent) = _iCurrentRating
         btnR1.Width = 100
         btnR2.Width = btnR1.Width
         btnR3.Width = btnR1.Width

@@ -332,6 +332,15 @@ Public Class MapToolsTests
         f.chkPublishVideos.Checked = True
         f.btnProcess.PerformClick()
         Assert.Equal("video", File.ReadAllText(sCloud & sVideo))
+        ' With the cloud out of reach, the edge data is not said to be finished.
+        Dim sEdge As String = pelritoUtils.GetMyDaldarixDesktopDataFolder() & "/SELNONO-Edge"
+        Directory.CreateDirectory(sEdge)
+        File.WriteAllText(sEdge & "/Edge1.JFL", KERB.Replace("Kerb", "CL").Replace("}", ",Rating:""Good""}"))
+        pelritoUtils.SetConfigSetting("FTPPORT", "1")
+        f.chkPublishVideos.Checked = False
+        f.chkPublishEdge.Checked = True
+        f.btnProcess.PerformClick()
+        Assert.DoesNotContain("Edge data finished", f.lstProgress.Items.Cast(Of String))
         CloseAllForms()
     End Sub
 

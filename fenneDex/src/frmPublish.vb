@@ -193,9 +193,10 @@ Public Class frmPublish
             Next
             zip.Save()
             zip = Nothing
-        Catch
+        Catch ex As Exception
             ' On a zip or FTP failure the staging files are left in place. The next PublishData
             ' call clears them.
+            AddProgressMsg(ex.Message)
             Return False
         End Try
 
@@ -218,7 +219,8 @@ Public Class frmPublish
             If Not kFTP.SendToFTP(sZipFile, "/public/" & Path.GetFileName(sZipFile), True) Then
                 Return False
             End If
-        Catch
+        Catch ex As Exception
+            AddProgressMsg(ex.Message)
             Return False
         End Try
 
@@ -263,7 +265,8 @@ Public Class frmPublish
                     Return False
                 End If
             Next
-        Catch
+        Catch ex As Exception
+            AddProgressMsg(ex.Message)
             Return False
         End Try
 
@@ -379,8 +382,7 @@ Public Class frmPublish
 
     End Sub
     ''' <summary>
-    ''' Results of PublishData and PublishVideos are not checked. "finished" is shown even after a
-    ''' failure.
+    ''' "finished" is shown only for a publish that succeeded.
     ''' </summary>
     Private Sub btnProcess_Click(sender As Object, e As EventArgs) Handles btnProcess.Click
 
@@ -388,26 +390,22 @@ Public Class frmPublish
 
         ' publish the edge shape file zip
         If chkPublishEdge.Checked Then
-            PublishData("EDGE", GetMyDaldarixDesktopDataFolder() & "\SELNONO-Edge", True)
-            AddProgressMsg("Edge data finished")
+            If PublishData("EDGE", GetMyDaldarixDesktopDataFolder() & "\SELNONO-Edge", True) Then AddProgressMsg("Edge data finished")
         End If
 
         ' publish the centre shape zip
         If chkPublishCentre.Checked Then
-            PublishData("CENTRE", GetMyDaldarixDesktopDataFolder() & "\SELNONO-Centre", True)
-            AddProgressMsg("Centre data finished")
+            If PublishData("CENTRE", GetMyDaldarixDesktopDataFolder() & "\SELNONO-Centre", True) Then AddProgressMsg("Centre data finished")
         End If
 
         ' publish the centre reflect shape zip
         If chkCentreReflect.Checked Then
-            PublishData("CENTREREFLECT", GetMyDaldarixDesktopDataFolder() & "\SELNONO-CentreReflect", True)
-            AddProgressMsg("Centre Reflect data finished")
+            If PublishData("CENTREREFLECT", GetMyDaldarixDesktopDataFolder() & "\SELNONO-CentreReflect", True) Then AddProgressMsg("Centre Reflect data finished")
         End If
 
         ' publish the edge reflect shape zip
         If chkEdgeReflect.Checked Then
-            PublishData("EDGEREFLECT", GetMyDaldarixDesktopDataFolder() & "\SELNONO-EdgeReflect", True)
-            AddProgressMsg("Edge Reflect data finished")
+            If PublishData("EDGEREFLECT", GetMyDaldarixDesktopDataFolder() & "\SELNONO-EdgeReflect", True) Then AddProgressMsg("Edge Reflect data finished")
         End If
 
         ' generate the videos
@@ -418,21 +416,18 @@ Public Class frmPublish
 
         ' publish the videos
         If chkPublishVideos.Checked Then
-            PublishVideos()
-            AddProgressMsg("Video publishing finished")
+            If PublishVideos() Then AddProgressMsg("Video publishing finished")
         End If
 
         ' publish the CatsEye shape file zip
         If chkPubCatsEye.Checked Then
             ' CatsEye and Reflect keep unrated lines.
-            PublishData("CATSEYE", GetMyDaldarixDesktopDataFolder() & "\SELNONO-CATSEYE", False)
-            AddProgressMsg("CatsEye data finished")
+            If PublishData("CATSEYE", GetMyDaldarixDesktopDataFolder() & "\SELNONO-CATSEYE", False) Then AddProgressMsg("CatsEye data finished")
         End If
 
         ' publish the Reflect shape file zip
         If chkPubReflect.Checked Then
-            PublishData("REFLECT", GetMyDaldarixDesktopDataFolder() & "\SELNONO-REFLECT", False)
-            AddProgressMsg("Reflect data finished")
+            If PublishData("REFLECT", GetMyDaldarixDesktopDataFolder() & "\SELNONO-REFLECT", False) Then AddProgressMsg("Reflect data finished")
         End If
 
         ' generate the CATSEYE videos
@@ -445,8 +440,7 @@ Public Class frmPublish
 
         ' publish the CatsEye videos
         If chkPubCatsEyeVid.Checked Then
-            PublishVideos()
-            AddProgressMsg("CatsEye Video publishing finished")
+            If PublishVideos() Then AddProgressMsg("CatsEye Video publishing finished")
         End If
 
         AddProgressMsg("Publishing Complete")

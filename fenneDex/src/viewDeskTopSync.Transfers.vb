@@ -408,6 +408,7 @@ Partial Public Class viewDeskTopSync
             TimerAutoMate.Enabled = False
         End If
         _bBusy = True
+        Try
         Dim sUser As String = GetConnectedDevicesUser()
         If sUser <> "" Then
             If MessageBox.Show("Send any outbox jobs to " & sUser & "'s connected device?", "VelvoLix", MessageBoxButtons.YesNo) = DialogResult.Yes Then
@@ -427,8 +428,10 @@ Partial Public Class viewDeskTopSync
 
             End If
         End If
+        Finally
         _bBusy = False
         If bTimerIsEnabled Then TimerAutoMate.Enabled = True
+        End Try
 
     End Sub
 
@@ -447,6 +450,7 @@ Partial Public Class viewDeskTopSync
             bTimerWasEnabled = True
             TimerAutoMate.Enabled = False
         End If
+        Try
         Me.AddProgress("*")
         Me.AddProgress(">Starting manual retrieval")
         Dim sUser As String = GetConnectedDevicesUser()
@@ -470,8 +474,10 @@ Partial Public Class viewDeskTopSync
         End If
 
 
+        Finally
         _bBusy = False
         If bTimerWasEnabled Then TimerAutoMate.Enabled = True
+        End Try
         Me.AddProgress(">Manual retrieval complete")
         AddProgress(">")
         ' taskless without needing to wait until the next TICK event
